@@ -23,3 +23,5 @@ export PGPASSWORD=h1218ni
 for f in schema.sql sample.sql; do
     psql -q -v ON_ERROR_STOP=1 -h localhost -U h1218ni -d h1218ni -f "$f" >/dev/null
 done
+# Oracle の DUAL（1 行表）を PostgreSQL に用意する
+psql -q -v ON_ERROR_STOP=1 -h localhost -U h1218ni -d h1218ni -c "CREATE VIEW DUAL AS SELECT 'X' AS DUMMY" >/dev/null
