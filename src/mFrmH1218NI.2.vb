@@ -1,19 +1,19 @@
 Partial Public Class mFrmH1218NI
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents txtCD As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txtTENPO As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt適用日付 As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt適用戻日 As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt数量１ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt金額１ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt数量２ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt金額２ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt数量３ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt金額３ As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt適用時間 As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txt適用戻時間 As WelvolorTextBox.WelvolorTextBox
-    Private WithEvents txtﾐｯｸｽﾏｯﾁ名 As WelvolorTextBox.WelvolorTextBox
+    Private WithEvents txtCD As NnsTextBox.NnsTextBox
+    Private WithEvents txtTENPO As NnsTextBox.NnsTextBox
+    Private WithEvents txt適用日付 As NnsTextBox.NnsTextBox
+    Private WithEvents txt適用戻日 As NnsTextBox.NnsTextBox
+    Private WithEvents txt数量１ As NnsTextBox.NnsTextBox
+    Private WithEvents txt金額１ As NnsTextBox.NnsTextBox
+    Private WithEvents txt数量２ As NnsTextBox.NnsTextBox
+    Private WithEvents txt金額２ As NnsTextBox.NnsTextBox
+    Private WithEvents txt数量３ As NnsTextBox.NnsTextBox
+    Private WithEvents txt金額３ As NnsTextBox.NnsTextBox
+    Private WithEvents txt適用時間 As NnsTextBox.NnsTextBox
+    Private WithEvents txt適用戻時間 As NnsTextBox.NnsTextBox
+    Private WithEvents txtﾐｯｸｽﾏｯﾁ名 As NnsTextBox.NnsTextBox
 
     Private Sub mFrmH1218MT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
