@@ -210,9 +210,10 @@ Namespace frmMIXMT_Out
         End Sub
 
         Private Sub mFrmMIXMT_OUT_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-            ' 主画面と同じ手順で端末設定を読み、DB を開く
+            ' 主画面と同じ手順で、プログラムのフォルダーの端末設定を読み DB を開く
+            ' （フォルダーは Application.StartupPath と同じ。テストの実行環境でもテストのフォルダーになる方で取る）
             mobjCommDB = New clsCommDB.mclsCommDB
-            mobjCommDB.mstrPATH = Application.StartupPath
+            mobjCommDB.mstrPATH = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("\"c, "/"c)
             If mobjCommDB.pfc共通開始() = False OrElse mobjCommDB.pfcDBOpen() = False Then
                 MsgBox("データベースに接続できませんでした。")
                 Call Me.Close()
