@@ -89,7 +89,7 @@ Namespace frmMASTER_GET
                 .Name = "dgvBody"
                 .ReadOnly = True
                 .RowHeadersVisible = False
-                .RowTemplate.Height = 21
+                .RowTemplate.Height = 27
                 .ScrollBars = ScrollBars.Vertical
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 .Size = New Size(409, 332)
@@ -99,11 +99,11 @@ Namespace frmMASTER_GET
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .DefaultCellStyle.Format = "0"
                 .Name = "CD"
-                .Width = 130
+                .Width = 150
             End With
             With Me.NM
                 .Name = "NM"
-                .Width = 258
+                .Width = 238
             End With
             '
             'pnlFoot

@@ -43,7 +43,7 @@ Namespace frmMIXMT_Out
         ' 画面の項目番号 2～14 の順の列（名前、見出し、幅、書式）
         Private ReadOnly mstr項目() As String = {"TENPO", "CD", "NM", "STRDATE", "STRTIME", "ENDDATE", "ENDTIME", "KOSU1", "KIN1", "KOSU2", "KIN2", "KOSU3", "KIN3"}
         Private ReadOnly mstr見出し() As String = {"店舗", "番号", "名称", "開始日", "開始時間", "終了日", "終了時間", "数量１", "金額１", "数量２", "金額２", "数量３", "金額３"}
-        Private ReadOnly mint幅() As Integer = {50, 50, 200, 96, 80, 96, 80, 56, 64, 56, 64, 56, 64}
+        Private ReadOnly mint幅() As Integer = {50, 50, 190, 110, 80, 110, 80, 56, 64, 56, 64, 56, 64}
         Private ReadOnly mstr書式() As String = {"0", "0", "", "0000/00/00", "00:00:00", "0000/00/00", "00:00:00", "#,##0", "#,##0", "#,##0", "#,##0", "#,##0", "#,##0"}
 
         Private mobjCommDB As clsCommDB.mclsCommDB
@@ -125,7 +125,7 @@ Namespace frmMIXMT_Out
                 .Name = "dgvBody"
                 .ReadOnly = True
                 .RowHeadersVisible = False
-                .RowTemplate.Height = 21
+                .RowTemplate.Height = 27
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 .Size = New Size(1033, 332)
                 .TabIndex = 2

@@ -90,7 +90,7 @@ Namespace frmSYOHN_SELECT
                 .MultiSelect = False
                 .Name = "dgvBody"
                 .RowHeadersVisible = False
-                .RowTemplate.Height = 21
+                .RowTemplate.Height = 27
                 .ScrollBars = ScrollBars.Vertical
                 .Size = New Size(509, 332)
                 .TabIndex = 0
@@ -106,13 +106,13 @@ Namespace frmSYOHN_SELECT
                 .HeaderText = "JANｺｰﾄﾞ"
                 .Name = "CD"
                 .ReadOnly = True
-                .Width = 130
+                .Width = 150
             End With
             With Me.NM
                 .HeaderText = "商品名称"
                 .Name = "NM"
                 .ReadOnly = True
-                .Width = 240
+                .Width = 220
             End With
             With Me.BUMON
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
