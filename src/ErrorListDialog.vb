@@ -29,17 +29,18 @@ Public Class ErrorListDialog
             .ForeColor = Color.Yellow
             .Font = New Font("ＭＳ Ｐゴシック", 15.75!, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Point, CType(128, Byte))
             .Location = New Point(8, 4)
-            .Size = New Size(409, 28)
+            .Size = New Size(409, 36)
             .Text = "商品取込エラー一覧"
             .TextAlign = ContentAlignment.MiddleCenter
         End With
         With dgvBody
-            .Location = New Point(8, 40)
+            .Location = New Point(8, 44)
             .Size = New Size(409, 320)
             .AllowUserToAddRows = False
             .AllowUserToDeleteRows = False
             .ReadOnly = True
             .RowHeadersVisible = False
+            .RowTemplate.Height = 27
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
             .Columns.Add("LINE", "行")
             .Columns.Add("MSG", "内容")
@@ -56,20 +57,20 @@ Public Class ErrorListDialog
             .BackColor = Color.LightCoral
             .Font = New Font("MS UI Gothic", 12.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
             .Location = New Point(8, 22)
-            .Size = New Size(80, 30)
+            .Size = New Size(80, 36)
             .Text = "戻る"
             .UseVisualStyleBackColor = False
         End With
         With pnlFoot
             .BackColor = Color.FromArgb(192, 192, 255)
             .BorderStyle = BorderStyle.Fixed3D
-            .Location = New Point(8, 368)
-            .Size = New Size(409, 60)
+            .Location = New Point(8, 372)
+            .Size = New Size(409, 66)
             .Controls.Add(lbl01)
             .Controls.Add(cmdExit)
         End With
         With Me
-            .ClientSize = New Size(425, 436)
+            .ClientSize = New Size(425, 446)
             .Controls.Add(lblTITLE)
             .Controls.Add(dgvBody)
             .Controls.Add(pnlFoot)

@@ -32,40 +32,40 @@ Public Class FrmH1218NI_設定
             .ForeColor = Color.Yellow
             .Font = New Font("ＭＳ Ｐゴシック", 15.75!, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Point, CType(128, Byte))
             .Location = New Point(8, 4)
-            .Size = New Size(409, 28)
+            .Size = New Size(409, 36)
             .Text = "端末設定"
             .TextAlign = ContentAlignment.MiddleCenter
         End With
         With lbl処理店舗
             .Font = fntItem
-            .Location = New Point(16, 52)
-            .Size = New Size(100, 23)
+            .Location = New Point(16, 56)
+            .Size = New Size(100, 27)
             .Text = "処理店舗"
         End With
         With txt処理店舗
             .Font = fntItem
-            .Location = New Point(120, 50)
-            .Size = New Size(70, 23)
+            .Location = New Point(120, 54)
+            .Size = New Size(70, 27)
             .MaxLength = 5
             .TextAlign = HorizontalAlignment.Right
         End With
         With lbl店舗名称
             .Font = fntItem
-            .Location = New Point(196, 52)
-            .Size = New Size(220, 23)
+            .Location = New Point(196, 56)
+            .Size = New Size(220, 27)
         End With
         With lbl開始モード
             .Font = fntItem
-            .Location = New Point(16, 92)
-            .Size = New Size(100, 23)
+            .Location = New Point(16, 96)
+            .Size = New Size(100, 27)
             .Text = "開始モード"
         End With
         For intI As Integer = 0 To 2
             rdoMode(intI) = New System.Windows.Forms.RadioButton
             With rdoMode(intI)
                 .Font = fntItem
-                .Location = New Point(120 + intI * 90, 90)
-                .Size = New Size(86, 23)
+                .Location = New Point(120 + intI * 90, 94)
+                .Size = New Size(86, 27)
                 .Text = strMode(intI)
             End With
             Me.Controls.Add(rdoMode(intI))
@@ -79,7 +79,7 @@ Public Class FrmH1218NI_設定
             .BackColor = Color.LightCoral
             .Font = fntButton
             .Location = New Point(8, 22)
-            .Size = New Size(80, 30)
+            .Size = New Size(80, 36)
             .Text = "戻る"
             .UseVisualStyleBackColor = False
         End With
@@ -93,7 +93,7 @@ Public Class FrmH1218NI_設定
             .ForeColor = Color.DarkGreen
             .Font = fntButton
             .Location = New Point(320, 22)
-            .Size = New Size(80, 30)
+            .Size = New Size(80, 36)
             .Text = "設定"
             .UseVisualStyleBackColor = False
         End With
@@ -101,11 +101,11 @@ Public Class FrmH1218NI_設定
             .BackColor = Color.FromArgb(192, 192, 255)
             .BorderStyle = BorderStyle.Fixed3D
             .Location = New Point(8, 136)
-            .Size = New Size(409, 60)
+            .Size = New Size(409, 66)
             .Controls.AddRange(New Control() {lbl01, cmdExit, lblSelect, cmdSelect})
         End With
         With Me
-            .ClientSize = New Size(425, 204)
+            .ClientSize = New Size(425, 210)
             .Controls.AddRange(New Control() {lblTITLE, lbl処理店舗, txt処理店舗, lbl店舗名称, lbl開始モード, pnlFoot})
             .FormBorderStyle = FormBorderStyle.Fixed3D
             .KeyPreview = True
