@@ -8,7 +8,7 @@ Namespace cntHaedPanel
 
         Private mlblTitle As New Label With {.AutoSize = True, .Font = New Font(Font.FontFamily, 16, FontStyle.Bold)}
         Private mlblPgm As New Label With {.AutoSize = True, .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
-        Private mlblInfo As New Label With {.AutoSize = True, .Font = New Font(Font.FontFamily, 11)}
+        Private mlblInfo As New Label With {.AutoSize = True, .Anchor = AnchorStyles.Top Or AnchorStyles.Right, .Font = New Font(Font.FontFamily, 11)}
 
         Public Sub New()
             BackColor = Color.Navy
@@ -32,6 +32,8 @@ Namespace cntHaedPanel
             mlblPgm.Location = New Point(Width - mlblPgm.PreferredWidth - 8, 8)
             mlblInfo.Text = mcntHP_NAME(3) & mcntHP_NAME(4) & "    " & mcntHP_NAME(5) & mcntHP_NAME(6) &
                             "    " & mcntHP_NAME(7) & mcntHP_NAME(8) & " " & mcntHP_NAME(9)
+            ' 左下は画面の処理区分表示に使われるので右寄せにする
+            mlblInfo.Location = New Point(Width - mlblInfo.PreferredWidth - 8, 60)
         End Sub
 
     End Class
