@@ -42,6 +42,14 @@ Namespace frmMASTER_GET
             InitializeComponent()
         End Sub
 
+        ' 閉じた後、呼出し元で入力中だった項目にフォーカスを戻してから返る（Windows と同じ順。呼出し元はそこから次の項目へ移って確認する）
+        Public Shadows Function ShowDialog() As DialogResult
+            Dim frmCaller = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f IsNot Me)
+            Dim ctlCaller As Control = If(frmCaller Is Nothing, Nothing, frmCaller.ActiveControl)
+            ShowDialog = MyBase.ShowDialog()
+            If ctlCaller IsNot Nothing Then ctlCaller.Focus()
+        End Function
+
         Private Sub InitializeComponent()
             Me.lblTITLE = New Label()
             Me.dgvBody = New DataGridView()
