@@ -109,7 +109,7 @@ Namespace NnsTextBox
         End Sub
 
         Private Sub subExitCheck()
-            If mblnChecked Then Exit Sub
+            If mblnChecked OrElse mblnErrNow Then Exit Sub      '誤りの表示待ち・表示中は再チェックしない
             mblnChecked = True
             mblnErrNow = False
             If Not NnsExitCheck Then
