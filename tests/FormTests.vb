@@ -519,4 +519,23 @@ Public Class FormTests
         Next
     End Sub
 
+    ' 規則：誤った日付を持つ間の F12 はフォーカスを動かすだけ。確認に「いいえ」でも書かず画面はそのまま
+    <Fact>
+    Public Sub J10_1_F12は誤った入力の間は書かず_いいえでも書かない()
+        subReset()
+        subNew("8")
+        Dim str = fncOK()
+        subType("txt適用日付", "20261332")
+        Assert.Equal("入力は 日付 です。", str(0))
+        ' F12 はボックスから抜けるだけ：もう一度知らせる
+        str = fncOK()
+        subKey(12)
+        Assert.Equal("入力は 日付 です。", str(0))
+        subType("txt適用日付", "20261201")
+        TestUi.subAnswerClick("いいえ")
+        subKey(12)
+        Assert.Equal({"8", "0"}, {Box("txtCD").Text, fncSql("SELECT COUNT(*) FROM M_MIXMT WHERE CD=8")})
+        subKey(3)
+    End Sub
+
 End Class
