@@ -16,18 +16,17 @@ End Class
 Public Class FormTests
     Implements IClassFixture(Of FormTests.Screen)
 
-    ' 画面を一度だけ作って表示する。終わりに設定ファイルを元に戻す
+    ' 画面を一度だけ作って表示する。終わりに設定ファイルを元（出力フォルダーの INI）に戻す
     Public Class Screen
         Implements IDisposable
         Public frm As mFrmH1218NI
         Public strStart As String               '起動時に開いた担当者参照の題
         Private mstrIni As String = Application.StartupPath & "/INI"
-        Private mbytOld As Byte()
+        Private mblnHad As Boolean = IO.Directory.Exists(Application.StartupPath & "/INI")
 
         Public Sub New()
             TestDb.Reset()
             NnsTextBox.NnsTextBox.NnsErrValueSh = False
-            If IO.File.Exists(mstrIni & "/WELVOLOR_MATE.xml") Then mbytOld = IO.File.ReadAllBytes(mstrIni & "/WELVOLOR_MATE.xml")
             ' プログラムは exe の横の INI を読む（dotnet test では テストホストのフォルダー）
             My.Computer.FileSystem.CopyDirectory(TestDb.OutDir & "/INI", mstrIni, True)
             ' 設定の担当者を未登録の 99 にする：起動時に担当者参照が開き、選んだ 1 になる
@@ -44,7 +43,7 @@ Public Class FormTests
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If Not frm.IsDisposed Then frm.Close()
-            If mbytOld Is Nothing Then IO.Directory.Delete(mstrIni, True) Else IO.File.WriteAllBytes(mstrIni & "/WELVOLOR_MATE.xml", mbytOld)
+            If mblnHad Then IO.File.Copy(TestDb.OutDir & "/INI/WELVOLOR_MATE.xml", mstrIni & "/WELVOLOR_MATE.xml", True) Else IO.Directory.Delete(mstrIni, True)
         End Sub
     End Class
 
