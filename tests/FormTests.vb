@@ -84,14 +84,6 @@ Public Class FormTests
         TestUi.subPump(400)
     End Sub
 
-    ' 次の画面に act で答える。ウィンドウマネージャーのない Xvfb では閉じた後に本画面へフォーカスが戻らないので、人の画面と同じく戻す
-    Private Sub subAnswerFocus(ByVal act As Action(Of Form))
-        TestUi.subAnswer(Sub(f)
-                             AddHandler f.HandleDestroyed, Sub() frm.ActiveControl.Focus()
-                             act(f)
-                         End Sub)
-    End Sub
-
     ' 次の MsgBox に OK で答え、その文言を返す箱
     Private Function fncOK() As String()
         Dim str(0) As String
@@ -158,10 +150,11 @@ Public Class FormTests
         Assert.Equal(1L, ModH1218NI_Main.glngIni担当者)
     End Sub
 
-    ' 見出しの版は本画面のアセンブリの製品版 1.11
-    <Fact(Skip:="Mono の Control.ProductVersion は AssemblyVersionAttribute を属性として探すので常に 1.0.0.0（Load の gstrVER = ""Ver "" & Me.ProductVersion）")>
+    ' 見出しの版は本画面の製品版（アセンブリは 1.11。Mono の Control.ProductVersion はそれを読まず 1.0.0.0 を返す）
+    <Fact>
     Public Sub J01_起動の見出しに版()
-        Assert.Equal("Ver 1.11", frm.CntHP.mcntHP_NAME(2))
+        Assert.Equal("Ver " & frm.ProductVersion, frm.CntHP.mcntHP_NAME(2))
+        Assert.Equal(New Version(1, 11, 0, 0), GetType(H1218NI.mFrmH1218NI).Assembly.GetName().Version)
     End Sub
 
     <Fact>
@@ -353,7 +346,7 @@ Public Class FormTests
     <Fact>
     Public Sub J09_F11検索で選んだ番号を表示()
         subReset()
-        subAnswerFocus(Sub(f) subPick(f, "CD", 2))
+        TestUi.subAnswer(Sub(f) subPick(f, "CD", 2))
         subKey(11)
         Assert.Equal({"2", "お菓子まとめ買い", "[ 変更処理 ]"}, {Box("txtCD").Text, Box("txtﾐｯｸｽﾏｯﾁ名").Text, frm.lbl処理区分.Text})
         Assert.Equal("4900000000078", fncCell(0, "JAN"))
