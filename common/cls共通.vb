@@ -101,30 +101,6 @@ Namespace cls共通
             Me.PerformLayout()
         End Sub
 
-        ' ファンクションキーの見出しとボタン（配信店舗設定画面と同じ形）
-        Private Sub subFkey(ByVal lbl As Label, ByVal strLblName As String, ByVal strKey As String, ByVal cmd As Button, ByVal strCmdName As String, ByVal strText As String, ByVal intLeft As Integer, ByVal colBack As Color, ByVal colFore As Color)
-            With lbl
-                .BackColor = Color.FromArgb(192, 192, 255)
-                .BorderStyle = BorderStyle.Fixed3D
-                .Font = New Font("MS UI Gothic", 9.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
-                .Location = New Point(intLeft, 8)
-                .Name = strLblName
-                .Size = New Size(78, 16)
-                .Text = strKey
-            End With
-            With cmd
-                .BackColor = colBack
-                .Font = New Font("MS UI Gothic", 12.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
-                .ForeColor = colFore
-                .Location = New Point(intLeft, 24)
-                .Name = strCmdName
-                .Size = New Size(80, 30)
-                .TabStop = False
-                .Text = strText
-                .UseVisualStyleBackColor = False
-            End With
-        End Sub
-
         ' 表示のたびに前回の入力を消す
         Private Sub mFrmPassWord_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
             If Me.Visible = True Then
@@ -158,5 +134,34 @@ Namespace cls共通
         End Sub
 
     End Class
+
+    ' 各画面共通
+    Friend Module mod共通
+
+        ' ファンクションキーの見出しとボタン（配信店舗設定画面と同じ形）
+        Friend Sub subFkey(ByVal lbl As Label, ByVal strLblName As String, ByVal strKey As String, ByVal cmd As Button, ByVal strCmdName As String, ByVal strText As String, ByVal intLeft As Integer, ByVal colBack As Color, ByVal colFore As Color)
+            With lbl
+                .BackColor = Color.FromArgb(192, 192, 255)
+                .BorderStyle = BorderStyle.Fixed3D
+                .Font = New Font("MS UI Gothic", 9.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
+                .Location = New Point(intLeft, 8)
+                .Name = strLblName
+                .Size = New Size(78, 16)
+                .Text = strKey
+            End With
+            With cmd
+                .BackColor = colBack
+                .Font = New Font("MS UI Gothic", 12.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
+                .ForeColor = colFore
+                .Location = New Point(intLeft, 24)
+                .Name = strCmdName
+                .Size = New Size(80, 30)
+                .TabStop = False
+                .Text = strText
+                .UseVisualStyleBackColor = False
+            End With
+        End Sub
+
+    End Module
 
 End Namespace

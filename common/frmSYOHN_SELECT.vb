@@ -132,8 +132,8 @@ Namespace frmSYOHN_SELECT
                 .Name = "pnlFoot"
                 .Size = New Size(509, 60)
             End With
-            subFkey(Me.lbl01, "lbl01", "F1", Me.cmdExit, "cmdExit", "戻る", 4, Color.LightCoral, Color.Black)
-            subFkey(Me.lblSelect, "lblSelect", "F12", Me.cmdSelect, "cmdSelect", "設定", 420, Color.WhiteSmoke, Color.DarkGreen)
+            cls共通.subFkey(Me.lbl01, "lbl01", "F1", Me.cmdExit, "cmdExit", "戻る", 4, Color.LightCoral, Color.Black)
+            cls共通.subFkey(Me.lblSelect, "lblSelect", "F12", Me.cmdSelect, "cmdSelect", "設定", 420, Color.WhiteSmoke, Color.DarkGreen)
             '
             'mFrmSYOHN_SELECT
             '
@@ -150,30 +150,6 @@ Namespace frmSYOHN_SELECT
             Me.pnlFoot.ResumeLayout(False)
             CType(Me.dgvBody, System.ComponentModel.ISupportInitialize).EndInit()
             Me.ResumeLayout(False)
-        End Sub
-
-        ' ファンクションキーの見出しとボタン（配信店舗設定画面と同じ形）
-        Private Sub subFkey(ByVal lbl As Label, ByVal strLblName As String, ByVal strKey As String, ByVal cmd As Button, ByVal strCmdName As String, ByVal strText As String, ByVal intLeft As Integer, ByVal colBack As Color, ByVal colFore As Color)
-            With lbl
-                .BackColor = Color.FromArgb(192, 192, 255)
-                .BorderStyle = BorderStyle.Fixed3D
-                .Font = New Font("MS UI Gothic", 9.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
-                .Location = New Point(intLeft, 8)
-                .Name = strLblName
-                .Size = New Size(78, 16)
-                .Text = strKey
-            End With
-            With cmd
-                .BackColor = colBack
-                .Font = New Font("MS UI Gothic", 12.0!, FontStyle.Bold, GraphicsUnit.Point, CType(128, Byte))
-                .ForeColor = colFore
-                .Location = New Point(intLeft, 24)
-                .Name = strCmdName
-                .Size = New Size(80, 30)
-                .TabStop = False
-                .Text = strText
-                .UseVisualStyleBackColor = False
-            End With
         End Sub
 
         ' 表示のたびに結果を消し、店舗の商品を読み直す（チェックなし）
