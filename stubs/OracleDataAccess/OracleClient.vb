@@ -49,10 +49,6 @@ Namespace Oracle.DataAccess.Client
             Return mtrn
         End Function
 
-        Public Function CreateCommand() As OracleCommand
-            Return New OracleCommand("", Me)
-        End Function
-
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
         End Sub
@@ -68,12 +64,6 @@ Namespace Oracle.DataAccess.Client
             mcnnOwner = cnn
             mtrn = trn
         End Sub
-
-        Public ReadOnly Property Connection As OracleConnection
-            Get
-                Return mcnnOwner
-            End Get
-        End Property
 
         Public Sub Commit()
             mtrn.Commit()
@@ -116,37 +106,6 @@ Namespace Oracle.DataAccess.Client
             Return prm
         End Function
 
-        Public Function Add(ByVal prm As OracleParameter) As OracleParameter
-            mlst.Add(prm)
-            Return prm
-        End Function
-
-        Public Function AddWithValue(ByVal strName As String, ByVal objValue As Object) As OracleParameter
-            Return Add(strName, objValue)
-        End Function
-
-        Public Sub Clear()
-            mlst.Clear()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mlst.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal intIndex As Integer) As OracleParameter
-            Get
-                Return mlst(intIndex)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal strName As String) As OracleParameter
-            Get
-                Return mlst.Find(Function(p) p.ParameterName.TrimStart(":"c) = strName.TrimStart(":"c))
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return mlst.GetEnumerator()
         End Function
@@ -159,13 +118,6 @@ Namespace Oracle.DataAccess.Client
         Public Property Connection As OracleConnection
         Public Property Transaction As OracleTransaction
         Public ReadOnly Property Parameters As New OracleParameterCollection
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal strSQL As String)
-            CommandText = strSQL
-        End Sub
 
         Public Sub New(ByVal strSQL As String, ByVal cnn As OracleConnection)
             CommandText = strSQL
@@ -249,10 +201,8 @@ Namespace Oracle.DataAccess.Client
         Implements IDisposable
 
         Private mrdr As DataTableReader
-        Private mdt As DataTable
 
         Friend Sub New(ByVal dt As DataTable)
-            mdt = dt
             mrdr = dt.CreateDataReader()
         End Sub
 
@@ -260,40 +210,14 @@ Namespace Oracle.DataAccess.Client
             Return mrdr.Read()
         End Function
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return mdt.Rows.Count > 0
-            End Get
-        End Property
-
-        Public ReadOnly Property FieldCount As Integer
-            Get
-                Return mdt.Columns.Count
-            End Get
-        End Property
-
         Default Public ReadOnly Property Item(ByVal strName As String) As Object
             Get
                 Return mrdr(strName)
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal intIndex As Integer) As Object
-            Get
-                Return mrdr(intIndex)
-            End Get
-        End Property
-
-        Public Function GetValue(ByVal intIndex As Integer) As Object
-            Return mrdr.GetValue(intIndex)
-        End Function
-
         Public Function IsDBNull(ByVal intIndex As Integer) As Boolean
             Return mrdr.IsDBNull(intIndex)
-        End Function
-
-        Public Function GetOrdinal(ByVal strName As String) As Integer
-            Return mrdr.GetOrdinal(strName)
         End Function
 
         Public Sub Close()
@@ -308,14 +232,10 @@ Namespace Oracle.DataAccess.Client
     Public Class OracleDataAdapter
         Implements IDisposable
 
-        Public Property SelectCommand As OracleCommand
+        Private SelectCommand As OracleCommand
 
         Public Sub New(ByVal cmd As OracleCommand)
             SelectCommand = cmd
-        End Sub
-
-        Public Sub New(ByVal strSQL As String, ByVal cnn As OracleConnection)
-            SelectCommand = New OracleCommand(strSQL, cnn)
         End Sub
 
         Public Function Fill(ByVal dt As DataTable) As Integer
