@@ -467,7 +467,7 @@ Partial Public Class mFrmH1218NI
                     ' cells are empty or zero, as both failure paths in fnc商品検索 leave them. A
                     ' lookup refused for any other reason keeps the row.
                     If mrsSYOHN.RowCount > 1 Then
-                        If rintNowRow > -1 Then
+                        If rintNowRow > -1 And rintNowRow + 1 < mrsSYOHN.RowCount Then   '最終行（新規行）は残す
                             '該当の名称が入っていない場合「0」の場合行削除
                             If CStr(mrsSYOHN(rintNowRow, "SYOHNNM").Value) = "" And _
                                 CInt(mrsSYOHN(rintNowRow, "BUMON").Value) = 0 And _

@@ -286,7 +286,7 @@ Public Class FormTests
         subJAN(1, "4900000000061")
         Assert.Equal({"ボールペン", "55", "110"}, {"SYOHNNM", "DKINS", "UKINS"}.Select(Function(c) fncCell(1, c)))
         Assert.Equal(3, frm.mrsSYOHN.RowCount)
-        For Each udt In {(2, "4900000000047", "商品コード4900000000047が重複しています。", 3), (2, "4900000000078", "すでに、ﾐｯｸｽﾏｯﾁ番号 : 2 にて使用されています。", 2), (1, "4900000000099", "入力された商品コードは存在しません。", 1)}
+        For Each udt In {(2, "4900000000047", "商品コード4900000000047が重複しています。", 3), (2, "4900000000078", "すでに、ﾐｯｸｽﾏｯﾁ番号 : 2 にて使用されています。", 3), (1, "4900000000099", "入力された商品コードは存在しません。", 2)}
             Dim str = fncOK()
             subJAN(udt.Item1, udt.Item2)
             Assert.Equal(udt.Item3, str(0).Trim())
@@ -319,6 +319,24 @@ Public Class FormTests
         subKey(10)
         Assert.Equal({"4900000000016", "4900000000023", "4900000000030", "4900000000047", "4900000000054", ""}, Enumerable.Range(0, frm.mrsSYOHN.RowCount).Select(Function(r) fncCell(r, "JAN")))
         Assert.Equal({"歯ブラシ", "80", "150"}, {"SYOHNNM", "DKINS", "UKINS"}.Select(Function(c) fncCell(4, c)))
+    End Sub
+
+    ' 規則：空の最終行で断られたコードは打ち直せ、行は消えない。続く F10 も全商品と空行を残す
+    <Fact>
+    Public Sub J07_1_空の最終行で断られても行は残り_打ち直しとF10で全商品()
+        subReset()
+        subNew("7")
+        subJAN(0, "4900000000047")
+        subJAN(1, "4900000000085")
+        fncOK()
+        subJAN(2, "4900000000999")
+        subJAN(2, "4900000000061")
+        TestUi.subAnswer(Sub(f)
+                             CType(TestUi.fncFind(f, "dgvBody"), DataGridView).Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("CD").Value) = "4900000000054").Cells("SEL").Value = True
+                             TestUi.subClick(f, "cmdSelect")
+                         End Sub)
+        subKey(10)
+        Assert.Equal({"4900000000047", "4900000000085", "4900000000061", "4900000000054", ""}, Enumerable.Range(0, frm.mrsSYOHN.RowCount).Select(Function(r) fncCell(r, "JAN")))
     End Sub
 
     <Fact>
