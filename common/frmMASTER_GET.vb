@@ -42,10 +42,12 @@ Namespace frmMASTER_GET
             InitializeComponent()
         End Sub
 
-        ' 閉じた後、呼出し元で入力中だった項目にフォーカスを戻してから返る（Windows と同じ順。呼出し元はそこから次の項目へ移って確認する）
+        ' 開く前と閉じた後、呼出し元で入力中だった項目にフォーカスを置く（Windows と同じ順：開くとその項目の LostFocus が動き、
+        ' 閉じた後は呼出し元がそこから次の項目へ移って確認する。Mono はメッセージボックスの後にフォーカスを遅れて戻す）
         Public Shadows Function ShowDialog() As DialogResult
             Dim frmCaller = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f IsNot Me)
             Dim ctlCaller As Control = If(frmCaller Is Nothing, Nothing, frmCaller.ActiveControl)
+            If ctlCaller IsNot Nothing Then ctlCaller.Focus()
             ShowDialog = MyBase.ShowDialog()
             If ctlCaller IsNot Nothing Then ctlCaller.Focus()
         End Function

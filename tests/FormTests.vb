@@ -157,39 +157,39 @@ Public Class FormTests
         Assert.Equal(New Version(1, 11, 0, 0), GetType(H1218NI.mFrmH1218NI).Assembly.GetName().Version)
     End Sub
 
-    <Fact>
-    Public Sub J02_Shift_F1で担当者変更_パスワード違いは断る()
-        subReset()
-        ' 担当者 2 を選び、違うパスワード 99：断られ、参照がもう一度開くので戻る
-        Dim strMsg(0) As String
+    ' Shift+F1 の担当者参照で 2 を選び、パスワード strPass を入れる。act はその後に開く画面への答え
+    Private mintPass As Integer                 'パスワード画面が開いた回数
+    Private Sub subStaff2(ByVal strPass As String, Optional ByVal act As Action(Of Form) = Nothing)
         TestUi.subAnswer(Sub(f)
                              TestUi.subAnswer(Sub(p)
-                                                  TestUi.subAnswer(Sub(m)
-                                                                       strMsg(0) = TestUi.fncMsgText(m)
-                                                                       TestUi.subAnswerClick("cmdExit")
-                                                                       TestUi.subClick(m, "OK")
-                                                                   End Sub)
-                                                  TestUi.fncFind(p, "txtPassWord").Text = "99"
+                                                  mintPass += 1
+                                                  If act IsNot Nothing Then TestUi.subAnswer(act)
+                                                  TestUi.fncFind(p, "txtPassWord").Text = strPass
                                                   TestUi.subClick(p, "cmdSelect")
                                               End Sub)
                              subPick(f, "CD", 2)
                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J02_Shift_F1で担当者変更_パスワード違いは断り参照からやり直す()
+        subReset()
+        ' 違うパスワード 99：断られ、参照がもう一度開く。また 2 を選びパスワード 1234（F1 で設定へ書くのは J14）
+        Dim strMsg(0) As String
+        subStaff2("99", Sub(m)
+                            strMsg(0) = TestUi.fncMsgText(m)
+                            subStaff2("1234")
+                            TestUi.subClick(m, "OK")
+                        End Sub)
         subKey(13)
         Assert.StartsWith("パスワードが違います", strMsg(0))
-        Assert.Equal({"山田太郎", "1"}, {frm.CntHP.mcntHP_NAME(9), CStr(ModH1218NI_Main.glngIni担当者)})
-        ' 正しいパスワード 1234：見出しと担当者・レベルが変わる
-        ' (断った後は明細にフォーカスが残り、次の Shift+F1 は担当者を確かめない：F3 で番号へ戻す)
-        subKey(3)
-        TestUi.subAnswer(Sub(f)
-                             TestUi.subAnswer(Sub(p)
-                                                  TestUi.fncFind(p, "txtPassWord").Text = "1234"
-                                                  TestUi.subClick(p, "cmdSelect")
-                                              End Sub)
-                             subPick(f, "CD", 2)
-                         End Sub)
-        subKey(13)
         Assert.Equal({"000002", "佐藤花子"}, {frm.CntHP.mcntHP_NAME(8), frm.CntHP.mcntHP_NAME(9)})
         Assert.Equal({2, 5}, {CInt(ModH1218NI_Main.glngIni担当者), ModH1218NI_Main.gintIni担当Level})
+        ' 変えた後の Shift+F1 もパスワードを訊く
+        mintPass = 0
+        subStaff2("1234")
+        subKey(13)
+        Assert.Equal(1, mintPass)
     End Sub
 
     <Fact>
