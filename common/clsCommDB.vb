@@ -132,7 +132,9 @@ Namespace clsCommDB
             Using ofd As New OpenFileDialog
                 With ofd
                     .InitialDirectory = mstrCSV_Read_Path
-                    .Filter = mstrCSV_Raed_Name & "|" & mstrCSV_Raed_Name & "|*.*|*.*"
+                    ' 名前の英字の大小すべての組合せを並べる（Windows は大小を問わず合わせ、Linux は区別する）
+                    .Filter = mstrCSV_Raed_Name & "|" & String.Join(";", mstrCSV_Raed_Name.Aggregate({""}.AsEnumerable(),
+                        Function(lst, c) lst.SelectMany(Function(s) {s & Char.ToUpper(c), s & Char.ToLower(c)}).Distinct())) & "|*.*|*.*"
                     .Title = mstrCSV_Read_Title
                     If InStr(mstrCSV_Read_File_Name, "*") = 0 Then .FileName = mstrCSV_Read_File_Name
                     If .ShowDialog() = DialogResult.OK Then
