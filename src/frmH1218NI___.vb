@@ -151,7 +151,7 @@ Public Class frmH1218NI_配信
     Private Sub subProc_全選択()
         '全店舗を選択
         For i = 0 To Me.dgvBody.RowCount - 1
-            dgvBody.Rows(i).Cells("SEL").Value = 1
+            dgvBody.Rows(i).Cells("SEL").Value = True
         Next
     End Sub
     ''' <summary>
@@ -161,7 +161,7 @@ Public Class frmH1218NI_配信
     Private Sub subProc_全解除()
         '全店舗の選択を解除
         For i = 0 To Me.dgvBody.RowCount - 1
-            dgvBody.Rows(i).Cells("SEL").Value = 0
+            dgvBody.Rows(i).Cells("SEL").Value = False
         Next
     End Sub
     Private Function fnc実行処理() As Boolean
@@ -235,7 +235,7 @@ Public Class frmH1218NI_配信
             For i = 0 To .dgvBody.RowCount - 1
                 omyRow = .dgvBody.Rows(i)
                 If CType(omyRow.Cells("CD").Value, Integer) = intTenpo Then
-                    .dgvBody.Rows(i).Cells("SEL").Value = 1
+                    .dgvBody.Rows(i).Cells("SEL").Value = True
                     .dgvBody.Refresh()
                     Exit For
                 End If

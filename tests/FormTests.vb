@@ -470,6 +470,34 @@ Public Class FormTests
         Assert.Equal({"0", "0"}, {fncSql("SELECT COUNT(*) FROM M_MIXMT WHERE CD=6"), fncSql("SELECT COUNT(*) FROM M_SYOHN WHERE MIX=6")})
     End Sub
 
+    ' 規則：配信店舗画面は開くと全店に印が見え、全解除（F6）の後に印を付けた店舗だけを配信先にする
+    <Fact>
+    Public Sub J11_1_配信店舗は開くと全店に印_全解除と印一つでその店舗だけ()
+        subReset(99999)
+        subType("txtTENPO", "1")
+        subNew("6")
+        subFill("全店")
+        subJAN(0, "4900000000054")
+        Dim lst As New List(Of Object)
+        TestUi.subAnswer(Sub(m)
+                             TestUi.subAnswer(Sub(d)
+                                                  Dim dgv = CType(TestUi.fncFind(d, "dgvBody"), DataGridView)
+                                                  lst.AddRange(dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("SEL").FormattedValue))
+                                                  subKeyMsg(dgv, Keys.F6)
+                                                  dgv.CurrentCell = dgv.Rows(2).Cells("SEL")
+                                                  subKeyMsg(dgv, Keys.Space)
+                                                  dgv.WindowTarget.OnMessage(Message.Create(dgv.Handle, &H101, New IntPtr(CInt(Keys.Space)), IntPtr.Zero))
+                                                  subKeyMsg(dgv, Keys.Down)
+                                                  TestUi.subAnswerClick("はい")
+                                                  TestUi.subClick(d, "設定")
+                                              End Sub)
+                             TestUi.subClick(m, "はい")
+                         End Sub)
+        subKey(12)
+        Assert.Equal(New Object() {True, True, True, True}, lst)   '印は Boolean の True（Mono は整数 1 を印なしに描く）
+        Assert.Equal({2}, ModH1218NI_Main.gudtT_CD.Skip(1))
+    End Sub
+
     <Fact>
     Public Sub J12_F9出力で店舗のミックスマッチをCSVへ()
         subReset()
