@@ -397,7 +397,7 @@ Public Class frmH1218NI_配信
                     .mstrNM = strSyohMei
                     .mintKin = intBaika
                     .minttenpoB = intTenpo
-                    .mintkinB = CType(drFind.Item("UKIN"), Integer)
+                    .mintkinB = intbaika_bk
 
                     .mlngSyohn = lngJAN
 
@@ -405,6 +405,7 @@ Public Class frmH1218NI_配信
                     ' On a price mismatch, the error dialog's answer decides whether checking
                     ' continues.
                     blnFlag = .mblnOutSyori
+                    .Dispose()
                 End With
             End If
         End If

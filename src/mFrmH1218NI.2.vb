@@ -61,18 +61,18 @@ Partial Public Class mFrmH1218NI
         '/ 共通処理の開始処理
         If gobjCommDB.pfc共通開始() = False Then
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
-            Exit Sub
+            End
         End If
 
         ' Runs only after the common start-up has succeeded.
         If gobjCommDB.pfcDBOpen = False Then
             MsgBox("データベースに接続できませんでした。強制終了いたします。")
-            Exit Sub
+            End
         End If
 
         ' Every data object shares the single connection opened by pfcDBOpen, so these assignments
-        ' must stay after the open check. On either failure above, Load exits before any object
-        ' gets a connection.
+        ' must stay after the open check. On either failure above, the program ends before any
+        ' object gets a connection.
         gcnnMate = gobjCommDB.mcnnMate
         gobjTenpo.mcnnMate = gobjCommDB.mcnnMate
         gobjMixmt.mcnnMate = gobjCommDB.mcnnMate

@@ -478,6 +478,7 @@ Partial Public Class mFrmH1218NI
                 Dim errlist As List(Of ErrorInfo) = items.OrderBy(Function(n) n.key).ToList()
                 Dim dlg As New ErrorListDialog(errlist)
                 dlg.ShowDialog(Me)
+                dlg.Dispose()
 
             End If
             Call CntFP.cntsubFP_Disp(1)

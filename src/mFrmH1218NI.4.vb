@@ -50,6 +50,7 @@ Partial Public Class mFrmH1218NI
                     Call SelectNextControl(Me.ActiveControl, True, True, True, True)
                     Call SelectNextControl(Me.ActiveControl, True, True, True, True)
                 End If
+                .Dispose()
             End With
         Else
             With gFrmMs_Get                     'マスタ参照
@@ -572,8 +573,11 @@ Partial Public Class mFrmH1218NI
                 Call .subミックス検索(strSQL)
                 blnRet = .fncSQL_DataTable_EXEC(strSQL)
                 If blnRet = True Then
-                    ' gDBTable is replaced only when the query succeeds.
                     gDBTable = .mDBTable
+                Else
+                    ' 読めない時は前の番号の商品を残さない
+                    gDBTable = New DataTable
+                    MsgBox("商品の読込みに失敗しました。", vbOKOnly, "警告")
                 End If
                 If mint処理区分 = 2 Or mint処理区分 = 3 Then
                     If gDBTable.Columns.Count > 0 Then

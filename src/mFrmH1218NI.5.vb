@@ -20,7 +20,7 @@ Partial Public Class mFrmH1218NI
         lngForRow = mrsSYOHN.RowCount
         mrsSYOHN.SuspendLayout()
         For lngRow = 0 To lngForRow - 2
-            If mrsSYOHN(lngRow, "JAN").Value Is "" Then
+            If Convert.ToString(mrsSYOHN(lngRow, "JAN").Value) = "" Then
                 Continue For
             End If
             Select Case mint処理区分

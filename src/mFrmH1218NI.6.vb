@@ -216,6 +216,7 @@ Partial Public Class mFrmH1218NI
                 'XMLﾌｧｲﾙのﾛｰﾄﾞが失敗しました。プログラムを終了します。
                 If .FncGET_MSG(90, 90) Then MsgBox(.mstrMsg_1)
             End With
+            End
         End Try
     End Sub
 

@@ -378,146 +378,150 @@ Partial Public Class mFrmH1218NI
         gobjSyohn.mtrnOracle = gtrnOracle
         gobjMixmt.mtrnOracle = gtrnOracle
 
-        Select Case mint処理区分
-            Case 1
-                ' 新規時 すでに存在するか
+        Try
+            Select Case mint処理区分
+                Case 1
+                    ' 新規時 すでに存在するか
 
 
-                ' 登録条件
-                '①存在する
-                '②商品マスターは上限以下の件数
-                If blnExist = True Then
-                    MsgBox("すでに登録されています。" & vbCrLf & vbCrLf & _
-                        "メンテナンス中に他で登録されたと思われます。", MsgBoxStyle.OkOnly, "警告")
-                    blnMix = False
-                Else
-                    CntFP.mcntFPstrMsg = "ミックスマッチ登録中です。"
-                    CntFP.cntsubFP_Disp(5)
+                    ' 登録条件
+                    '①存在する
+                    '②商品マスターは上限以下の件数
+                    If blnExist = True Then
+                        MsgBox("すでに登録されています。" & vbCrLf & vbCrLf & _
+                            "メンテナンス中に他で登録されたと思われます。", MsgBoxStyle.OkOnly, "警告")
+                        blnMix = False
+                    Else
+                        CntFP.mcntFPstrMsg = "ミックスマッチ登録中です。"
+                        CntFP.cntsubFP_Disp(5)
 
-                    'ミックスマッチデータ設定
+                        'ミックスマッチデータ設定
 
-                    'データセット
-                    ' 一旦ワークテーブル
-                    SubSyohn_Data_Get()
-                    ' SubSyohn_Data_Get above must run before this block, because Fnc商品_Mix_登録
-                    ' reads the mudt格納 entries and gintM_Max that it fills.
-                    With gobjMixmt
+                        'データセット
+                        ' 一旦ワークテーブル
+                        SubSyohn_Data_Get()
+                        ' SubSyohn_Data_Get above must run before this block, because Fnc商品_Mix_登録
+                        ' reads the mudt格納 entries and gintM_Max that it fills.
+                        With gobjMixmt
 
-                        .mintKAISYA = gintIni会社
-                        .mintTENPO = gintM_Tenpo
-                        .mintCD = gintM_Cd
-                        ' ミックスマッチ
-                        '追加
-                        blnMix = FncMIX_新規処理()
+                            .mintKAISYA = gintIni会社
+                            .mintTENPO = gintM_Tenpo
+                            .mintCD = gintM_Cd
+                            ' ミックスマッチ
+                            '追加
+                            blnMix = FncMIX_新規処理()
+                            If blnMix = True Then
+                                ' The send with mode 1 runs only after the bundle row has been
+                                ' written successfully.
+                                blnMix = .Fnc送信ミックス処理(1)
+                            Else
+                                blnMix = False
+                            End If
+
+                        End With
+                        ' 商品 作成前に前回分の削除いれる
+                        If blnMix = True Then blnMix = Fnc商品_Mix_削除()
+
+                        ' Product links are registered only after the old links have been cleared,
+                        ' so a product dropped from the grid does not keep this bundle code.
                         If blnMix = True Then
-                            ' The send with mode 1 runs only after the bundle row has been
-                            ' written successfully.
-                            blnMix = .Fnc送信ミックス処理(1)
+                            blnMix = Fnc商品_Mix_登録()
                         Else
                             blnMix = False
                         End If
-
-                    End With
-                    ' 商品 作成前に前回分の削除いれる
-                    blnMix = Fnc商品_Mix_削除()
-
-                    ' Product links are registered only after the old links have been cleared,
-                    ' so a product dropped from the grid does not keep this bundle code.
-                    If blnMix = True Then
-                        blnMix = Fnc商品_Mix_登録()
-                    Else
-                        blnMix = False
                     End If
-                End If
-            Case 2
-                '①商品データは存在するミックスマッチ一括削除後、登録
-                If blnExist = False Then
-                    MsgBox("まだ登録されていません。" & vbCrLf & vbCrLf & _
-                        "メンテナンス中に他で削除されたと思われます。", MsgBoxStyle.OkOnly, "警告")
-                    blnMix = False
-                Else
-                    CntFP.mcntFPstrMsg = "ミックスマッチ変更中です。"
-                    CntFP.cntsubFP_Disp(5)
+                Case 2
+                    '①商品データは存在するミックスマッチ一括削除後、登録
+                    If blnExist = False Then
+                        MsgBox("まだ登録されていません。" & vbCrLf & vbCrLf & _
+                            "メンテナンス中に他で削除されたと思われます。", MsgBoxStyle.OkOnly, "警告")
+                        blnMix = False
+                    Else
+                        CntFP.mcntFPstrMsg = "ミックスマッチ変更中です。"
+                        CntFP.cntsubFP_Disp(5)
 
-                    'ミックスマッチデータ設定
+                        'ミックスマッチデータ設定
 
-                    'データセット
-                    ' 一旦ワークテーブル
-                    SubSyohn_Data_Get()
-                    With gobjMixmt
+                        'データセット
+                        ' 一旦ワークテーブル
+                        SubSyohn_Data_Get()
+                        With gobjMixmt
 
-                        .mintKAISYA = gintIni会社
-                        .mintTENPO = gintM_Tenpo
-                        .mintCD = gintM_Cd
-                        ' ミックスマッチ
-                        '変更
-                        blnMix = FncMIX_変更処理()
+                            .mintKAISYA = gintIni会社
+                            .mintTENPO = gintM_Tenpo
+                            .mintCD = gintM_Cd
+                            ' ミックスマッチ
+                            '変更
+                            blnMix = FncMIX_変更処理()
+                            If blnMix = True Then
+                                blnMix = .Fnc送信ミックス処理(1)
+                            Else
+                                blnMix = False
+                            End If
+
+                        End With
+                        ' 商品 作成前に前回分の削除いれる
+                        If blnMix = True Then blnMix = Fnc商品_Mix_削除()
+
                         If blnMix = True Then
-                            blnMix = .Fnc送信ミックス処理(1)
+                            blnMix = Fnc商品_Mix_登録()
                         Else
                             blnMix = False
                         End If
-
-                    End With
-                    ' 商品 作成前に前回分の削除いれる
-                    blnMix = Fnc商品_Mix_削除()
-
-                    If blnMix = True Then
-                        blnMix = Fnc商品_Mix_登録()
-                    Else
-                        blnMix = False
                     End If
-                End If
-            Case 3
-                '①商品データは存在するミックスマッチ一括削除後、登録
-                If blnExist = False Then
+                Case 3
+                    '①商品データは存在するミックスマッチ一括削除後、登録
+                    If blnExist = False Then
 
-                    MsgBox("まだ登録されていません。" & vbCrLf & vbCrLf & _
-                        "メンテナンス中に他で削除されたと思われます。", MsgBoxStyle.OkOnly, "警告")
-                    blnMix = False
+                        MsgBox("まだ登録されていません。" & vbCrLf & vbCrLf & _
+                            "メンテナンス中に他で削除されたと思われます。", MsgBoxStyle.OkOnly, "警告")
+                        blnMix = False
 
-                Else
-                    CntFP.mcntFPstrMsg = "ミックスマッチ削除中です。"
-                    CntFP.cntsubFP_Disp(5)
+                    Else
+                        CntFP.mcntFPstrMsg = "ミックスマッチ削除中です。"
+                        CntFP.cntsubFP_Disp(5)
 
-                    'ミックスマッチデータ設定
+                        'ミックスマッチデータ設定
 
-                    'データセット
-                    ' 一旦ワークテーブル
-                    With gobjMixmt
+                        'データセット
+                        ' 一旦ワークテーブル
+                        With gobjMixmt
 
-                        ' The delete order is the reverse of add and change: the send with
-                        ' mode 2 runs first, and the bundle rows are removed only if it
-                        ' succeeds. SubSyohn_Data_Get is not called here, because Fnc商品_Mix_削除
-                        ' works from gDBTable.
-                        .mintKAISYA = gintIni会社
-                        .mintTENPO = gintM_Tenpo
-                        .mintCD = gintM_Cd
+                            ' The delete order is the reverse of add and change: the send with
+                            ' mode 2 runs first, and the bundle rows are removed only if it
+                            ' succeeds. SubSyohn_Data_Get is not called here, because Fnc商品_Mix_削除
+                            ' works from gDBTable.
+                            .mintKAISYA = gintIni会社
+                            .mintTENPO = gintM_Tenpo
+                            .mintCD = gintM_Cd
 
-                        ' ミックスマッチ
-                        '削除
-                        blnMix = .Fnc送信ミックス処理(2)
-                        If blnMix = True Then
-                            blnMix = FncMIX_削除処理()
+                            ' ミックスマッチ
+                            '削除
+                            blnMix = .Fnc送信ミックス処理(2)
+                            If blnMix = True Then
+                                blnMix = FncMIX_削除処理()
+                            Else
+                                blnMix = False
+                            End If
+
+                        End With
+
+                        ' 商品 作成前に前回分の削除いれる
+                        If Fnc商品_Mix_削除() = True Then
+
                         Else
                             blnMix = False
                         End If
-
-                    End With
-
-                    ' 商品 作成前に前回分の削除いれる
-                    If Fnc商品_Mix_削除() = True Then
-
-                    Else
-                        blnMix = False
                     End If
-                End If
 
 
-        End Select
+            End Select
+        Catch ex As Exception
+            blnMix = False
+        End Try
 
         ' Commit happens only when every step reported success. Each branch sets blnMix, and
-        ' the refused add or change paths leave it False.
+        ' the refused add or change paths, or a step that throws, leave it False: all is rolled back.
         If blnMix = True Then
             gtrnOracle.Commit()
 
@@ -552,6 +556,7 @@ Partial Public Class mFrmH1218NI
             CntFP.cntsubFP_Disp(5)
         Else
             '取消ログ作成　必要ないものとする
+            gtrnOracle.Rollback()
             MsgBox("ミックスマッチコード : " & mintCD & " の登録(削除)に失敗しました。")
         End If
 

@@ -273,7 +273,7 @@ Partial Public Class mFrmH1218NI
                         ' 実行処理
                         Call Fnc実行処理_MultiSub(int処理区分)
                     End If
-
+                    .Dispose()
                 End With
 
             Case 削除
@@ -305,9 +305,13 @@ Partial Public Class mFrmH1218NI
 
 
         '実際の登録処理
-        Fncflag = Fnc実行処理_Multi_Go(int処理区分)
+        Try
+            Fncflag = Fnc実行処理_Multi_Go(int処理区分)
+        Catch ex As Exception
+            Fncflag = False
+        End Try
 
-        ' Commit and logging happen only when every step reported success.
+        ' Commit and logging happen only when every step reported success; otherwise all is rolled back.
         If Fncflag = True Then
             '登録処理クラスが成功したら、コミット
             gtrnOracle.Commit()
@@ -343,6 +347,7 @@ Partial Public Class mFrmH1218NI
             CntFP.cntsubFP_Disp(5)
 
         Else
+            gtrnOracle.Rollback()
             MsgBox("ミックスマッチコード : " & mintCD & " の登録(削除)に失敗しました。")
         End If
 

@@ -260,6 +260,23 @@ Public Class FormTests
         Assert.Equal("4", fncSql("SELECT COUNT(*) FROM M_MIXMT"))
     End Sub
 
+    ' 規則：番号の商品一覧が読めない時は知らせ、前に出した番号の商品を出さない
+    <Fact>
+    Public Sub J05_1_商品一覧が読めない時は前の番号の商品を出さない()
+        subReset()
+        subType("txtCD", "1")
+        subKey(3)
+        TestDb.Scalar("ALTER TABLE M_BUMON RENAME TO M_BUMON_X")
+        Try
+            Dim str = fncOK()
+            subType("txtCD", "2")
+            Assert.Equal("商品の読込みに失敗しました。", str(0))
+            Assert.DoesNotContain("4900000000016", Enumerable.Range(0, frm.mrsSYOHN.RowCount).Select(Function(r) fncCell(r, "JAN")))
+        Finally
+            TestDb.Scalar("ALTER TABLE M_BUMON_X RENAME TO M_BUMON")
+        End Try
+    End Sub
+
     ' 新しい番号 7 を始め、最後の金額から抜けて明細の空行を作る
     Private Sub subNew(ByVal strCD As String)
         subType("txtCD", strCD)
@@ -383,6 +400,17 @@ Public Class FormTests
         subKey(12)
     End Sub
 
+    ' F12 の確認（はい）の後の MsgBox に OK で答え、その文言を返す
+    Private Function fncRunMsg() As String
+        Dim str(0) As String
+        TestUi.subAnswer(Sub(m)
+                             TestUi.subAnswerClick("OK", str)
+                             TestUi.subClick(m, "はい")
+                         End Sub)
+        subKey(12)
+        Return str(0)
+    End Function
+
     <Fact>
     Public Sub J10_F12一店舗で新規_変更_削除()
         subReset()
@@ -468,6 +496,19 @@ Public Class FormTests
         Assert.Equal("商品登録なきため削除として扱います。", lst.Last())
         Assert.Equal("ミックスマッチコード : 6 を削除しました。", frm.CntFP.mcntFPstrMsg)
         Assert.Equal({"0", "0"}, {fncSql("SELECT COUNT(*) FROM M_MIXMT WHERE CD=6"), fncSql("SELECT COUNT(*) FROM M_SYOHN WHERE MIX=6")})
+        ' 違う売価は比べた税込で出す：店舗 2 の緑茶（税込 107、税抜 98）
+        subType("txtTENPO", "1")
+        subType("txtCD", "1")
+        subYesThen(Sub(d)
+                       subYesThen(Sub(e)
+                                      lst.Add(TestUi.fncFind(e, "lbltenpoB").Text & " " & TestUi.fncFind(e, "lblKinB").Text)
+                                      TestUi.subClick(e, "戻る")
+                                  End Sub)
+                       TestUi.subClick(d, "設定")
+                       TestUi.subClick(d, "戻る")
+                   End Sub)
+        subKey(12)
+        Assert.Equal("2 107", lst.Last())
     End Sub
 
     ' 規則：配信店舗画面は開くと全店に印が見え、全解除（F6）の後に印を付けた店舗だけを配信先にする
@@ -496,6 +537,32 @@ Public Class FormTests
         subKey(12)
         Assert.Equal(New Object() {True, True, True, True}, lst)   '印は Boolean の True（Mono は整数 1 を印なしに描く）
         Assert.Equal({2}, ModH1218NI_Main.gudtT_CD.Skip(1))
+    End Sub
+
+    ' 規則：全店舗の F12 が書込みの途中で失敗（画面の値が数にならない）すると全て戻し、次の F12 は書ける
+    <Fact>
+    Public Sub J11_2_全店舗のF12の途中の失敗は全て戻し_次のF12は書ける()
+        subReset(99999)
+        For Each strKin In {"", "0"}
+            subType("txtTENPO", "1")
+            subNew("6")
+            subFill("全店")
+            subType("txt金額２", strKin)
+            subJAN(0, "4900000000054")
+            Dim str(0) As String
+            Dim tmr As Timer = Nothing
+            TestUi.subAnswer(Sub(m)
+                                 TestUi.subAnswer(Sub(d)
+                                                      TestUi.subAnswerClick("はい")
+                                                      TestUi.subClick(d, "設定")
+                                                      tmr = TestUi.subAnswerClick("OK", str)
+                                                  End Sub)
+                                 TestUi.subClick(m, "はい")
+                             End Sub)
+            subKey(12)
+            tmr.Dispose()
+            Assert.Equal({If(strKin = "", "ミックスマッチコード : 6 の登録(削除)に失敗しました。", Nothing), If(strKin = "", "0", "2")}, {str(0), fncSql("SELECT COUNT(*) FROM M_SYOHN WHERE MIX=6")})
+        Next
     End Sub
 
     <Fact>
@@ -574,6 +641,39 @@ Public Class FormTests
         subKey(12)
         Assert.Equal({"8", "0"}, {Box("txtCD").Text, fncSql("SELECT COUNT(*) FROM M_MIXMT WHERE CD=8")})
         subKey(3)
+    End Sub
+
+    ' 規則：一店舗の F12 が途中で失敗（ミックスマッチ行が書けない・画面の値が数にならない）すると全て戻し、次の F12 は書ける
+    <Fact>
+    Public Sub J10_2_F12の途中の失敗は全て戻し_次のF12は書ける()
+        subReset()
+        TestDb.Scalar("ALTER TABLE M_MIXMT ADD CONSTRAINT NG_NM CHECK (NM <> 'NG')")
+        Try
+            subNew("5")
+            subFill("NG")
+            subJAN(0, "4900000000047")
+            Assert.Equal("ミックスマッチコード : 5 の登録(削除)に失敗しました。", fncRunMsg())
+            ' 変更 1：緑茶にチェック（外れる）、名前が書けない
+            subType("txtCD", "1")
+            subClickCell(0, "DELCHK")
+            subType("txtﾐｯｸｽﾏｯﾁ名", "NG")
+            Assert.Equal("ミックスマッチコード : 1 の登録(削除)に失敗しました。", fncRunMsg())
+        Finally
+            TestDb.Scalar("ALTER TABLE M_MIXMT DROP CONSTRAINT NG_NM")
+        End Try
+        Assert.Equal({"0", "1,1,1", "0"}, {fncSql("SELECT COUNT(*) FROM M_SYOHN WHERE MIX=5"), fncSql("SELECT STRING_AGG(MIX::TEXT, ',' ORDER BY CD) FROM M_SYOHN WHERE TENPO=1 AND MIX=1"), fncSql("SELECT COUNT(*) FROM S_SYOHN")})
+        ' 金額２を空に：数にならない
+        subNew("5")
+        subFill("テスト")
+        subType("txt金額２", "")
+        subJAN(0, "4900000000047")
+        Assert.Equal("ミックスマッチコード : 5 の登録(削除)に失敗しました。", fncRunMsg())
+        Assert.Equal("0", fncSql("SELECT COUNT(*) FROM M_SYOHN WHERE MIX=5"))
+        subNew("5")
+        subFill("テスト")
+        subJAN(0, "4900000000047")
+        subRun()
+        Assert.Equal("ミックスマッチコード : 5 を新規登録しました。", frm.CntFP.mcntFPstrMsg)
     End Sub
 
 End Class
