@@ -93,11 +93,7 @@ Public Class DialogTests
                              TestUi.subClick(f, "cmdSearch")
                              intRows = CType(TestUi.fncFind(f, "dgvBody"), DataGridView).RowCount
                              ' F9 出力：保存の画面でファイル名を入れて保存、終了のメッセージに OK
-                             TestUi.subAnswer(Sub(d)
-                                                  TestUi.fncFindAll(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
-                                                  TestUi.subAnswerClick("OK")
-                                                  TestUi.subClick(d, "Save")
-                                              End Sub)
+                             TestUi.subAnswerSave(strFile)
                              TestUi.subClick(f, "cmdOut")
                              TestUi.subClick(f, "cmdExit")
                          End Sub)

@@ -572,11 +572,7 @@ Public Class FormTests
         IO.File.Delete(strFile)
         TestUi.subAnswer(Sub(f)
                              TestUi.subClick(f, "cmdSearch")
-                             TestUi.subAnswer(Sub(d)
-                                                  TestUi.fncFindAll(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
-                                                  TestUi.subAnswerClick("OK")
-                                                  TestUi.subClick(d, "Save")
-                                              End Sub)
+                             TestUi.subAnswerSave(strFile)
                              TestUi.subClick(f, "cmdOut")
                              TestUi.subClick(f, "cmdExit")
                          End Sub)

@@ -31,6 +31,15 @@ Public Module TestUi
                          End Sub)
     End Function
 
+    ' 次に開く保存の画面（Mono の FileDialog）でファイル名 strFile を入れて保存し、その後の MsgBox に OK で答える
+    Public Sub subAnswerSave(ByVal strFile As String)
+        subAnswer(Sub(d)
+                      fncFindAll(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+                      subAnswerClick("OK")
+                      subClick(d, "Save")
+                  End Sub)
+    End Sub
+
     ' 画面のボタンを Text（&は無視）または Name で探して押す。Mono の MessageBox は英語表示なので「はい」等も読み替える
     Public Sub subClick(ByVal frm As Form, ByVal strButton As String)
         Dim strEng As String = Choose(Array.IndexOf({"はい", "いいえ", "キャンセル"}, strButton) + 2, strButton, "Yes", "No", "Cancel")
