@@ -104,7 +104,7 @@ Public Class frmH1218NI_配信
     ''' 戻る処理
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub cmdExit_Click1(sender As System.Object, e As System.EventArgs) Handles cmdExit.Click
+    Private Sub cmdExit_Click(sender As System.Object, e As System.EventArgs) Handles cmdExit.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Call Me.Close()
     End Sub

@@ -22,7 +22,7 @@ Partial Public Class mFrmH1218NI
 
     'イベントプロシージャ
     '---------------------------------------------------------------------
-    Private Sub FrmH1218MT_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub mFrmH1218NI_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Dim i As Integer
 
         ''項目名テキストボックスコントロールの作成
@@ -331,7 +331,7 @@ Partial Public Class mFrmH1218NI
 
     End Sub
 
-    Private Sub FrmH1218MT_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub mFrmH1218NI_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ''ファンクションキー別
         If e.KeyCode = Keys.ShiftKey Then
             Call CntFP.cntsubFP_Disp(2)
@@ -367,7 +367,7 @@ Partial Public Class mFrmH1218NI
         End If
     End Sub
 
-    Private Sub FrmH1218MT_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub mFrmH1218NI_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If (e.KeyCode = System.Windows.Forms.Keys.ShiftKey) Then
             Call CntFP.cntsubFP_Disp(1)
         End If

@@ -15,7 +15,7 @@ Partial Public Class mFrmH1218NI
     Private WithEvents txt適用戻時間 As NnsTextBox.NnsTextBox
     Private WithEvents txtﾐｯｸｽﾏｯﾁ名 As NnsTextBox.NnsTextBox
 
-    Private Sub mFrmH1218MT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub mFrmH1218NI_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         ' Written back into Xml初期設定 before the common shutdown runs. The user number is
         ' zero-padded to six digits, so 42 becomes "000042".
@@ -47,7 +47,7 @@ Partial Public Class mFrmH1218NI
 
     End Sub
 
-    Private Sub mFrmH1218MT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub mFrmH1218NI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Taken from the assembly's product version.
         gstrVER = "Ver " & Me.ProductVersion
