@@ -213,7 +213,7 @@ Partial Public Class mFrmH1218NI
                 If blnRet = True Then
                     Call subミックスマッチ判定_Get(int店舗, int条件)
                     ' Assigned products are listed only when an existing promotion is edited.
-                    If mint処理区分 = 2 Or mint処理区分 = 3 Then
+                    If mint処理区分 = 変更 Or mint処理区分 = 削除 Then
                         Call sub該当商品()
                     End If
                 Else
@@ -239,26 +239,26 @@ Partial Public Class mFrmH1218NI
 
         ' An existing record may be edited only in modes 0, 2 and 3. In mode 1 it counts as a
         ' duplicate.
-        If mint処理区分 = 0 Or mint処理区分 = 2 Or mint処理区分 = 3 Then
+        If mint処理区分 = フリー Or mint処理区分 = 変更 Or mint処理区分 = 削除 Then
             Call subミックスマッチ内容表示()
             lblミックスマッチコメント.Text = ""
-            If mint処理区分 = 0 Then mint処理区分 = 2
+            If mint処理区分 = フリー Then mint処理区分 = 変更
             Call sub処理区分画面設定()
 
-            Fkey(3) = True
-            Fkey(7) = True
-            Fkey(8) = True
+            Fkey(F中止) = True
+            Fkey(F変更) = True
+            Fkey(F削除) = True
             Fkey(F実行) = True
 
-            Fkey(1) = False
-            Fkey(5) = False
-            Fkey(6) = False
-            Fkey(9) = False
+            Fkey(F終了) = False
+            Fkey(Fフリー) = False
+            Fkey(F新規) = False
+            Fkey(F出力) = False
             Fkey(F検索) = False
             Fkey(F担当) = False
             Fkey(F設定) = False
 
-            If mint処理区分 = 3 Then
+            If mint処理区分 = 削除 Then
                 Fkey(F商品選択) = False
                 Fkey(F商品取込) = False
             Else
@@ -331,10 +331,10 @@ Partial Public Class mFrmH1218NI
 
                 ' A new promotion is started only in mode 0 or 1. The defaults from item slots 4
                 ' to 14 fill the fields in screen order.
-                If mint処理区分 = 0 Or mint処理区分 = 1 Then
+                If mint処理区分 = フリー Or mint処理区分 = 新規 Then
 
                     lblミックスマッチコメント.Text = ""
-                    mint処理区分 = 1
+                    mint処理区分 = 新規
                     txtﾐｯｸｽﾏｯﾁ名.Text = Trim(mudt項目Data(4).mstrNewSet)
                     txt適用日付.Text = Format(Trim(mudt項目Data(5).mstrNewSet), "0000/00/00")
                     txt適用時間.Text = Format(Trim(mudt項目Data(6).mstrNewSet), "00:00")
@@ -348,19 +348,19 @@ Partial Public Class mFrmH1218NI
                     txt金額３.Text = Format(CInt(Trim(mudt項目Data(14).mstrNewSet)), "######0")
                     Call sub処理区分画面設定()
 
-                    Fkey(3) = True
+                    Fkey(F中止) = True
                     Fkey(F実行) = True
-                    Fkey(1) = False
-                    Fkey(5) = False
-                    Fkey(6) = False
-                    Fkey(7) = False
-                    Fkey(8) = False
-                    Fkey(9) = False
+                    Fkey(F終了) = False
+                    Fkey(Fフリー) = False
+                    Fkey(F新規) = False
+                    Fkey(F変更) = False
+                    Fkey(F削除) = False
+                    Fkey(F出力) = False
                     Fkey(F検索) = False
                     Fkey(F担当) = False
                     Fkey(F設定) = False
 
-                    If mint処理区分 = 3 Then
+                    If mint処理区分 = 削除 Then
                         Fkey(F商品選択) = False
                         Fkey(F商品取込) = False
                     Else
@@ -579,7 +579,7 @@ Partial Public Class mFrmH1218NI
                     gDBTable = New DataTable
                     MsgBox("商品の読込みに失敗しました。", vbOKOnly, "警告")
                 End If
-                If mint処理区分 = 2 Or mint処理区分 = 3 Then
+                If mint処理区分 = 変更 Or mint処理区分 = 削除 Then
                     If gDBTable.Columns.Count > 0 Then
                         Call subテーブル表示(True)
                     End If
@@ -619,7 +619,7 @@ Partial Public Class mFrmH1218NI
         Next
 
         ' Mode 3 changes the screen only after the rows are loaded.
-        If mint処理区分 = 3 Then
+        If mint処理区分 = 削除 Then
             Call subモード変更()
 
         End If

@@ -65,48 +65,48 @@ Partial Public Class mFrmH1218NI
         Call CntHP.mcntHP_Disp()
 
         CntFP.mcntFPintF_FUNC(0) = True
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F1"
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPintF_FUNC(F終了) = True
+        CntFP.mcntFPstrL_NAME(F終了) = "F1"
+        CntFP.mcntFPstrB_NAME(F終了) = "終了"
+        CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(F終了) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(3) = False
-        CntFP.mcntFPstrL_NAME(3) = "F3"
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPintF_FUNC(F中止) = False
+        CntFP.mcntFPstrL_NAME(F中止) = "F3"
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
+        CntFP.mcntFPcolBColor(F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(F中止) = Color.Red
 
-        CntFP.mcntFPintF_FUNC(5) = True
-        CntFP.mcntFPstrL_NAME(5) = "F5"
-        CntFP.mcntFPstrB_NAME(5) = "フリー"
-        CntFP.mcntFPcolBColor(5) = gcolBフリー
-        CntFP.mcntFPcolFColor(5) = gcolFフリー
+        CntFP.mcntFPintF_FUNC(Fフリー) = True
+        CntFP.mcntFPstrL_NAME(Fフリー) = "F5"
+        CntFP.mcntFPstrB_NAME(Fフリー) = "フリー"
+        CntFP.mcntFPcolBColor(Fフリー) = gcolBフリー
+        CntFP.mcntFPcolFColor(Fフリー) = gcolFフリー
 
 
-        CntFP.mcntFPintF_FUNC(6) = True
-        CntFP.mcntFPstrL_NAME(6) = "F6"
-        CntFP.mcntFPstrB_NAME(6) = "新規"
-        CntFP.mcntFPcolBColor(6) = gcolB新規
-        CntFP.mcntFPcolFColor(6) = gcolF新規
+        CntFP.mcntFPintF_FUNC(F新規) = True
+        CntFP.mcntFPstrL_NAME(F新規) = "F6"
+        CntFP.mcntFPstrB_NAME(F新規) = "新規"
+        CntFP.mcntFPcolBColor(F新規) = gcolB新規
+        CntFP.mcntFPcolFColor(F新規) = gcolF新規
 
-        CntFP.mcntFPintF_FUNC(7) = True
-        CntFP.mcntFPstrL_NAME(7) = "F7"
-        CntFP.mcntFPstrB_NAME(7) = "変更"
-        CntFP.mcntFPcolBColor(7) = gcolB変更
-        CntFP.mcntFPcolFColor(7) = gcolF変更
+        CntFP.mcntFPintF_FUNC(F変更) = True
+        CntFP.mcntFPstrL_NAME(F変更) = "F7"
+        CntFP.mcntFPstrB_NAME(F変更) = "変更"
+        CntFP.mcntFPcolBColor(F変更) = gcolB変更
+        CntFP.mcntFPcolFColor(F変更) = gcolF変更
 
-        CntFP.mcntFPintF_FUNC(8) = True
-        CntFP.mcntFPstrL_NAME(8) = "F8"
-        CntFP.mcntFPstrB_NAME(8) = "削除"
-        CntFP.mcntFPcolBColor(8) = gcolB削除
-        CntFP.mcntFPcolFColor(8) = gcolF削除
+        CntFP.mcntFPintF_FUNC(F削除) = True
+        CntFP.mcntFPstrL_NAME(F削除) = "F8"
+        CntFP.mcntFPstrB_NAME(F削除) = "削除"
+        CntFP.mcntFPcolBColor(F削除) = gcolB削除
+        CntFP.mcntFPcolFColor(F削除) = gcolF削除
 
-        CntFP.mcntFPintF_FUNC(9) = True
-        CntFP.mcntFPstrL_NAME(9) = "F9"
-        CntFP.mcntFPstrB_NAME(9) = "出力"
-        CntFP.mcntFPcolBColor(9) = gcolB印字
-        CntFP.mcntFPcolFColor(9) = gcolF印字
+        CntFP.mcntFPintF_FUNC(F出力) = True
+        CntFP.mcntFPstrL_NAME(F出力) = "F9"
+        CntFP.mcntFPstrB_NAME(F出力) = "出力"
+        CntFP.mcntFPcolBColor(F出力) = gcolB印字
+        CntFP.mcntFPcolFColor(F出力) = gcolF印字
 
         CntFP.mcntFPintF_FUNC(F商品選択) = True
         CntFP.mcntFPstrL_NAME(F商品選択) = "F10"
@@ -132,11 +132,11 @@ Partial Public Class mFrmH1218NI
         CntFP.mcntFPcolBColor(F担当) = Color.LightGray
         CntFP.mcntFPcolFColor(F担当) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(17) = True
-        CntFP.mcntFPstrL_NAME(17) = "F5 "
-        CntFP.mcntFPstrB_NAME(17) = "設定"
-        CntFP.mcntFPcolBColor(17) = Color.LightGray
-        CntFP.mcntFPcolFColor(17) = Color.Black
+        CntFP.mcntFPintF_FUNC(F設定) = True
+        CntFP.mcntFPstrL_NAME(F設定) = "F5 "
+        CntFP.mcntFPstrB_NAME(F設定) = "設定"
+        CntFP.mcntFPcolBColor(F設定) = Color.LightGray
+        CntFP.mcntFPcolFColor(F設定) = Color.Black
 
         CntFP.mcntFPintF_FUNC(F商品取込) = True
         CntFP.mcntFPstrL_NAME(F商品取込) = "F10"
@@ -166,7 +166,7 @@ Partial Public Class mFrmH1218NI
         ' call below.
         mconCONTROL = Me.txtTENPO
 
-        mint処理区分 = 0
+        mint処理区分 = フリー
 
         Call sub処理区分画面設定()
         '画面項目定義XML読込み******************************************************************
@@ -258,19 +258,19 @@ Partial Public Class mFrmH1218NI
             Me.mrsSYOHN.RowCount = 0
         End If
         '初期にセットする
-        Fkey(1) = True
-        Fkey(3) = True
-        Fkey(5) = True
-        Fkey(6) = True
-        Fkey(7) = True
-        Fkey(8) = True
-        Fkey(9) = True
-        Fkey(10) = False
-        Fkey(11) = True
-        Fkey(12) = False
-        Fkey(13) = True
-        Fkey(17) = True
-        Fkey(22) = False
+        Fkey(F終了) = True
+        Fkey(F中止) = True
+        Fkey(Fフリー) = True
+        Fkey(F新規) = True
+        Fkey(F変更) = True
+        Fkey(F削除) = True
+        Fkey(F出力) = True
+        Fkey(F商品選択) = False
+        Fkey(F検索) = True
+        Fkey(F実行) = False
+        Fkey(F担当) = True
+        Fkey(F設定) = True
+        Fkey(F商品取込) = False
 
         Call subFkey_Function()
 
@@ -395,7 +395,7 @@ Partial Public Class mFrmH1218NI
         Else
             ' This applies only to quit, cancel and the staff key. NnsExitCheck is turned off on
             ' the focused box alone, and the False branch turns it back on for every box.
-            If intI = 1 Or intI = 3 Or intI = F担当 Then
+            If intI = F終了 Or intI = F中止 Or intI = F担当 Then
                 intIndex = CType(Me.ActiveControl, Object).Tag
                 Select Case intIndex
                     Case Is = 2 : Me.txtTENPO.NnsExitCheck = False
@@ -422,23 +422,23 @@ Partial Public Class mFrmH1218NI
     End Sub
 
     Private Sub CntFP_cntFkey_Down(e As Integer) Handles CntFP.cntFkey_Down
-        If e = 1 Then
+        If e = F終了 Then
             Call Me.Close()
-        ElseIf e = 3 Then
+        ElseIf e = F中止 Then
             Call sub画面初期化()
-        ElseIf e = 5 Then
-            mint処理区分 = 0
+        ElseIf e = Fフリー Then
+            mint処理区分 = フリー
             Call sub処理区分画面設定()
-        ElseIf e = 6 Then
-            mint処理区分 = 1
+        ElseIf e = F新規 Then
+            mint処理区分 = 新規
             Call sub処理区分画面設定()
-        ElseIf e = 7 Then
-            mint処理区分 = 2
+        ElseIf e = F変更 Then
+            mint処理区分 = 変更
             Call sub処理区分画面設定()
-        ElseIf e = 8 Then
-            mint処理区分 = 3
+        ElseIf e = F削除 Then
+            mint処理区分 = 削除
             Call sub処理区分画面設定()
-        ElseIf e = 9 Then
+        ElseIf e = F出力 Then
             Call subOUT()
 
         ElseIf e = F商品選択 Then
@@ -590,30 +590,30 @@ Partial Public Class mFrmH1218NI
     Private Sub sub処理区分画面設定()
 
         Select Case mint処理区分
-            Case 0
+            Case フリー
                 Me.BackColor = gcolBフリー
                 Me.lbl処理区分.ForeColor = gcolFフリー
                 Me.lbl処理区分.Text = gstrフリー処理
-            Case 1
+            Case 新規
                 Me.BackColor = gcolB新規
                 Me.lbl処理区分.Text = gstr新規処理
                 Me.lbl処理区分.ForeColor = gcolF新規
                 Me.lbl処理区分.Text = gstr新規処理
 
-            Case 2
+            Case 変更
                 Me.BackColor = gcolB変更
                 Me.lbl処理区分.Text = gstr新規処理
                 Me.lbl処理区分.ForeColor = gcolF変更
                 Me.lbl処理区分.Text = gstr変更処理
                 Call subモード変更()
-            Case 3
+            Case 削除
                 Me.BackColor = gcolB削除
                 Me.lbl処理区分.Text = gstr新規処理
                 Me.lbl処理区分.ForeColor = gcolF削除
                 Me.lbl処理区分.Text = gstr削除処理
                 Call subモード変更()
 
-            Case 4
+            Case 出力
                 Me.BackColor = gcolB印字
                 Me.lbl処理区分.Text = gstr印字処理
                 Me.lbl処理区分.ForeColor = gcolF印字

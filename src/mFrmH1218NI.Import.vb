@@ -243,15 +243,13 @@ Partial Public Class mFrmH1218NI
         strData = Split(mXml画面定義.Xml数量1, ",")
         sub各項目定義変換処理(strData, 9)
         strData = Split(mXml画面定義.Xml金額1, ",")
-        ' The F constants 10 to 13 double as slot numbers, so their values fix where these
-        ' definitions are stored.
-        sub各項目定義変換処理(strData, F商品選択)
+        sub各項目定義変換処理(strData, 10)
         strData = Split(mXml画面定義.Xml数量2, ",")
-        sub各項目定義変換処理(strData, F検索)
+        sub各項目定義変換処理(strData, 11)
         strData = Split(mXml画面定義.Xml金額2, ",")
-        sub各項目定義変換処理(strData, F実行)
+        sub各項目定義変換処理(strData, 12)
         strData = Split(mXml画面定義.Xml数量3, ",")
-        sub各項目定義変換処理(strData, F担当)
+        sub各項目定義変換処理(strData, 13)
         strData = Split(mXml画面定義.Xml金額3, ",")
         sub各項目定義変換処理(strData, 14)
 

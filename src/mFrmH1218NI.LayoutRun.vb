@@ -333,11 +333,11 @@ Partial Public Class mFrmH1218NI
         Else
             '****************************************
             ' 問い合わせ表示
-            If mint処理区分 = 1 Then
+            If mint処理区分 = 新規 Then
                 strMSG = "　新規登録処理　を実行してもいいですか？　"
-            ElseIf mint処理区分 = 2 Then
+            ElseIf mint処理区分 = 変更 Then
                 strMSG = "　変更登録処理　を実行してもいいですか？　"
-            ElseIf mint処理区分 = 3 Then
+            ElseIf mint処理区分 = 削除 Then
                 strMSG = "　削除処理　を実行してもいいですか？　"
             End If
 
@@ -380,7 +380,7 @@ Partial Public Class mFrmH1218NI
 
         Try
             Select Case mint処理区分
-                Case 1
+                Case 新規
                     ' 新規時 すでに存在するか
 
 
@@ -430,7 +430,7 @@ Partial Public Class mFrmH1218NI
                             blnMix = False
                         End If
                     End If
-                Case 2
+                Case 変更
                     '①商品データは存在するミックスマッチ一括削除後、登録
                     If blnExist = False Then
                         MsgBox("まだ登録されていません。" & vbCrLf & vbCrLf & _
@@ -469,7 +469,7 @@ Partial Public Class mFrmH1218NI
                             blnMix = False
                         End If
                     End If
-                Case 3
+                Case 削除
                     '①商品データは存在するミックスマッチ一括削除後、登録
                     If blnExist = False Then
 
@@ -529,14 +529,14 @@ Partial Public Class mFrmH1218NI
             Select Case mint処理区分
                 ' Store codes are padded to 5 digits and bundle codes to 3. Example: store 12
                 ' and code 7 are logged as 00012 and 007.
-                Case 1
+                Case 新規
                     ' 新規
                     gobjCommDB.psbログ出力(gstrPGMID & ",店舗コード:" & Format(gintM_Tenpo, "00000") & _
                                          ",ﾐｯｸｽﾏｯﾁコード:" & Format(gintM_Cd, "000") & ",商品件数:" & Format(gintM_Max, "#0") & _
                                          ",担当者:" & Format(glngIni担当者, "00000") & " をミックスマッチマスターに新規登録しました。")
 
                     CntFP.mcntFPstrMsg = "ミックスマッチコード : " & gintM_Cd & " を新規登録しました。"
-                Case 2
+                Case 変更
                     ' 変更
                     gobjCommDB.psbログ出力(gstrPGMID & ",店舗コード:" & Format(gintM_Tenpo, "00000") & _
                                            ",ﾐｯｸｽﾏｯﾁコード:" & Format(gintM_Cd, "000") & ",商品件数:" & Format(gintM_Max, "#0") & _
@@ -545,7 +545,7 @@ Partial Public Class mFrmH1218NI
                     CntFP.mcntFPstrMsg = "ミックスマッチコード : " & gintM_Cd & " を変更登録しました。"
                 ' The delete log has no product count, because gintM_Max is not refreshed on
                 ' this path.
-                Case 3
+                Case 削除
                     ' 削除
                     gobjCommDB.psbログ出力(gstrPGMID & ",店舗コード:" & Format(gintM_Tenpo, "00000") & _
                                           ",ﾐｯｸｽﾏｯﾁコード:" & Format(gintM_Cd, "000") & " 担当者:" & Format(glngIni担当者, "00000") & _

@@ -24,11 +24,11 @@ Partial Public Class mFrmH1218NI
                 Continue For
             End If
             Select Case mint処理区分
-                Case 2
+                Case 変更
                     mrsSYOHN(lngRow, "DELCHK").Value = False
                     mrsSYOHN(lngRow, "DELCHK").Selectable = True
                     mrsSYOHN(lngRow, "JAN").Enabled = True
-                Case 3
+                Case 削除
                     '削除/解除 を選択不能
                     mrsSYOHN(lngRow, "DELCHK").Value = True
                     mrsSYOHN(lngRow, "DELCHK").Selectable = False
@@ -426,7 +426,7 @@ Partial Public Class mFrmH1218NI
 
         ' Codes are checked only in new (1) and modify (2) modes. In delete mode the JAN cells are
         ' disabled.
-        If mint処理区分 = 1 Or mint処理区分 = 2 Then
+        If mint処理区分 = 新規 Or mint処理区分 = 変更 Then
             If mrsSYOHN.CurrentCell.Name = "JAN" Then
 
                 ' A cell that was never given a value passes with no lookup.
@@ -545,7 +545,7 @@ Partial Public Class mFrmH1218NI
 
         ' Cases with no body do nothing. Of these keys, only Home in the JAN cell acts.
         Select Case e.KeyCode
-            Case F担当
+            Case Keys.Enter
             Case Keys.Left
             Case Keys.Right
             Case Keys.Up

@@ -203,9 +203,9 @@ Partial Public Class mFrmH1218NI
         ' runs without asking.
         If gblnIni実行chk = False Then
         Else
-            If mint処理区分 = 1 Then
+            If mint処理区分 = 新規 Then
                 strMsg = "　新規登録処理　を実行してもいいですか？　"
-            ElseIf mint処理区分 = 2 Then
+            ElseIf mint処理区分 = 変更 Then
                 strMsg = "　変更登録処理　を実行してもいいですか？　"
             ElseIf mint処理区分 = 削除 Then
                 strMsg = "　削除処理　を実行してもいいですか？　"
@@ -228,18 +228,18 @@ Partial Public Class mFrmH1218NI
         SubSyohnMulti_Data_Get()
 
         ' ミックスマッチ変更かつ登録する商品が1件もなかった場合
-        If int処理区分 = 2 And gintS_Max = 0 Then
+        If int処理区分 = 変更 And gintS_Max = 0 Then
             MsgBox("商品登録なきため削除として扱います。", MsgBoxStyle.OkOnly, "注意")
             int処理区分 = 削除
         End If
 
         Select Case int処理区分
-            Case 1
+            Case 新規
                 CntFP.mcntFPstrMsg = "ミックスマッチ新規登録中です。"
                 ' Shows the progress message before the slow work starts; the Refresh below makes
                 ' it appear at once.
                 CntFP.cntsubFP_Disp(5)
-            Case 2
+            Case 変更
                 CntFP.mcntFPstrMsg = "ミックスマッチ変更登録中です。"
                 CntFP.cntsubFP_Disp(5)
             Case 削除
@@ -252,7 +252,7 @@ Partial Public Class mFrmH1218NI
         ' 選択された処理区分にしたがって、
         ' 該当する処理の前に行う処理をここで実行する
         Select Case int処理区分
-            Case 1, 2
+            Case 新規, 変更
 
                 ' In this branch the local mode was not switched to delete, so it still equals
                 ' mint処理区分.
@@ -319,7 +319,7 @@ Partial Public Class mFrmH1218NI
 
             Select Case int処理区分
 
-                Case 1
+                Case 新規
                     ' Codes are zero-padded in the log, so promotion 7 is written as "007" and
                     ' staff 42 as "00042".
                     log出力用 = New String() {gstrPGMID, ",ﾐｯｸｽﾏｯﾁコード:", Format(gintM_Cd, "000"), ",店舗数:", Format(gintT_Max, "#0"), _
@@ -328,7 +328,7 @@ Partial Public Class mFrmH1218NI
                     gobjCommDB.psbログ出力(String.Concat(log出力用))
 
                     CntFP.mcntFPstrMsg = "ミックスマッチコード : " & gintM_Cd & " を新規登録しました。"
-                Case 2
+                Case 変更
                     log出力用 = New String() {gstrPGMID, ",ﾐｯｸｽﾏｯﾁコード:", Format(gintM_Cd, "000"), ",店舗数:", Format(gintT_Max, "#0"), _
                                              ",商品件数:", Format(gintS_Max, "#0"), ",担当者:", Format(glngIni担当者, "00000"), _
                                              " をミックスマッチマスターに変更登録しました。"}
@@ -371,7 +371,7 @@ Partial Public Class mFrmH1218NI
 
         Select Case int処理区分
 
-            Case 1 '商品登録数による新規登録処理
+            Case 新規 '商品登録数による新規登録処理
                 '↓↓↓商品登録多台数による新規登録処理↓↓↓
                 If Fnc商品ミックス登録_Multi() = True Then
 
@@ -387,7 +387,7 @@ Partial Public Class mFrmH1218NI
                 End If
                 '↑↑↑商品登録多台数による新規登録処理↑↑↑
 
-            Case 2
+            Case 変更
 
                 '↓↓↓商品データ削除↓↓↓
                 If Fnc削除処理_Multi() Then
