@@ -519,10 +519,8 @@ Partial Public Class mFrmH1218NI
     '   想定戻値：なし
     '=========================================================================================
     Private Sub subミックスマッチ内容表示()
-        Dim i As Integer
-        i = 0
         ' Only the first record of the promotion buffer is shown.
-        With gobjMixmt.mudtMIXMT(i)
+        With gobjMixmt.mudtMIXMT(0)
 
             txtﾐｯｸｽﾏｯﾁ名.Text = .mstrNM
             txt適用日付.Text = Format(.mintSTRDATE, "0000/00/00")
@@ -546,10 +544,8 @@ Partial Public Class mFrmH1218NI
     '該当商品処理
     '=========================================================================================
     Private Sub sub該当商品()
-        Dim intLoopCnt As Integer
         Dim blnRet As Boolean
         Dim strSQL As String = vbNullString
-        intLoopCnt = 0
 
         With gobjSyohn                                                                                              '共通クラスに会社コードをセット
             .mintKaisya = gintIni会社
@@ -592,12 +588,10 @@ Partial Public Class mFrmH1218NI
     End Sub
 
     Private Sub subテーブル表示(ByVal blnRet As Boolean)
-        Dim intCnt As Integer
         Dim intCounter As Integer
         Dim dtrDBRow As DataRow
 
         intCounter = 0
-        intCnt = gDBTable.Columns.Count
 
         ' Rows are written from index 0 and one row is added per record, plus this one. If the
         ' grid starts empty, three products give four rows: 0 to 2 are filled and 3 is left blank

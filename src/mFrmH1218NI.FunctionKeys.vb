@@ -375,7 +375,6 @@ Partial Public Class mFrmH1218NI
 
     Private Sub CntFP_cntFkey_Mouse(e As Boolean, intI As Integer) Handles CntFP.cntFkey_Mouse
         Dim intIndex As Integer
-        Dim bytI As Integer
         If e = False Then
             mblnChk_Cancel = False
             mblnFButton_On = False

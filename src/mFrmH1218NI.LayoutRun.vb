@@ -13,7 +13,6 @@ Partial Public Class mFrmH1218NI
     ''' </summary>
     Private Sub sub画面項目セット処理()
 
-        Dim intLoop As Integer
         Dim intMax As Integer
         Dim intindex As Integer
         Dim uProject As 項目
@@ -323,7 +322,6 @@ Partial Public Class mFrmH1218NI
     ''' </summary>
     Private Sub sub実行処理()
         Dim strMSG As String = ""
-        Dim i As Integer = 0
         Dim blnExist As Boolean
         Dim blnMix As Boolean
         Dim rtn As DialogResult
@@ -578,13 +576,13 @@ Partial Public Class mFrmH1218NI
         Dim blnExist As Boolean
         Dim i As Integer
 
-        Dim gmaxcnt As Integer
+        Dim intMaxcnt As Integer
         Dim drDatarow As DataRow
 
         Fnc商品_Mix_削除 = True
-        Dim gstrSql As String = ""
+        Dim strSql As String = ""
         ' レコード数
-        gmaxcnt = gDBTable.Rows.Count
+        intMaxcnt = gDBTable.Rows.Count
 
         'ミックスマッチデータ設定'データセット
         With gobjSyohn
@@ -599,15 +597,15 @@ Partial Public Class mFrmH1218NI
             End If
             .mintMix = gintM_Cd
 
-            gstrSql = ""
-            If .Fncミックス削除(gstrSql) = True Then
-                blnExist = .FncSQL_write_Exec_No(gstrSql)               ' 登録実行
+            strSql = ""
+            If .Fncミックス削除(strSql) = True Then
+                blnExist = .FncSQL_write_Exec_No(strSql)               ' 登録実行
                 If blnExist = True Then
                     ' After the bulk SQL, every product listed in gDBTable is sent again one
                     ' at a time. Column 0 holds the product code, and the loop stops at the
                     ' first send that fails. An empty gDBTable returns True once the bulk SQL
                     ' has run.
-                    For i = 0 To gmaxcnt - 1
+                    For i = 0 To intMaxcnt - 1
                         drDatarow = gDBTable.Rows(i)
                         .sub商品_Clear_All()
                         .mudtSYOHN(0).mintKAISYA = gintIni会社
@@ -641,8 +639,8 @@ Partial Public Class mFrmH1218NI
 
         ' Links each kept grid product to the bundle, then sends that product's master record
         ' with mode 1.
-        Dim gstrSql As String
-        Dim gintCnt As Integer
+        Dim strSql As String
+        Dim intCnt As Integer
 
         Fnc商品_Mix_登録 = True
 
@@ -651,17 +649,17 @@ Partial Public Class mFrmH1218NI
             ' mudt格納 is 1-based and holds exactly gintM_Max entries. SubSyohn_Data_Get must
             ' run first to fill both. With gintM_Max = 0 the loop does not run and the result
             ' stays True.
-            For gintCnt = 1 To gintM_Max
-                .mintTenpo = mudt格納(gintCnt).mintTenpo
-                .mlngCd = mudt格納(gintCnt).mlngJAN
-                .mintMix = mudt格納(gintCnt).mintMIX
-                gstrSql = ""
-                If .Fncミックス登録(gstrSql) = True Then
-                    If .FncSQL_write_Exec_No(gstrSql) = True Then
+            For intCnt = 1 To gintM_Max
+                .mintTenpo = mudt格納(intCnt).mintTenpo
+                .mlngCd = mudt格納(intCnt).mlngJAN
+                .mintMix = mudt格納(intCnt).mintMIX
+                strSql = ""
+                If .Fncミックス登録(strSql) = True Then
+                    If .FncSQL_write_Exec_No(strSql) = True Then
                         .sub商品_Clear_All()
                         .mudtSYOHN(0).mintKAISYA = gintIni会社
-                        .mudtSYOHN(0).mintTENPO = mudt格納(gintCnt).mintTenpo
-                        .mudtSYOHN(0).mlngCD = mudt格納(gintCnt).mlngJAN
+                        .mudtSYOHN(0).mintTENPO = mudt格納(intCnt).mintTenpo
+                        .mudtSYOHN(0).mlngCD = mudt格納(intCnt).mlngJAN
                         ' 商品マスター更新
                         If .Fnc送信商品ファイル処理(1) = False Then
                             Fnc商品_Mix_登録 = False
@@ -691,15 +689,15 @@ Partial Public Class mFrmH1218NI
         ' rows that were never ticked are kept.
         Dim intcnt As Integer
         Dim i As Integer
-        Dim gmaxcnt As Integer
+        Dim intMaxcnt As Integer
 
-        gmaxcnt = mrsSYOHN.RowCount
+        intMaxcnt = mrsSYOHN.RowCount
 
         ' 初期化
         ReDim mudt格納(-1)
         ' mudt格納 starts empty, so rows left from an earlier run never carry over.
         intcnt = 0
-        For i = 0 To gmaxcnt - 1
+        For i = 0 To intMaxcnt - 1
             '未入力行判定
             If mrsSYOHN(i, "JAN").Value Is Nothing Then
                 Continue For
@@ -745,13 +743,11 @@ Partial Public Class mFrmH1218NI
         ' transaction.
         Dim strsql As String = ""
 
-        Dim gobjMixmt_New As clsMIXMT.mclsMIXMT
 
 
         FncMIX_新規処理 = True
-        gobjMixmt_New = gobjMixmt
 
-        With gobjMixmt_New
+        With gobjMixmt
 
             ' Clearing must come before SubMix_Data_Get. Clearing after it would wipe the
             ' product numbers just set.
@@ -782,13 +778,11 @@ Partial Public Class mFrmH1218NI
         ' transaction.
         Dim strsql As String = ""
 
-        Dim gobjMixmt_New As clsMIXMT.mclsMIXMT
 
 
         FncMIX_変更処理 = True
-        gobjMixmt_New = gobjMixmt
 
-        With gobjMixmt_New
+        With gobjMixmt
 
             ' Clearing must come before SubMix_Data_Get, as in FncMIX_新規処理.
             .subミックスマッチ_Clear_All()          ' まず クリア後

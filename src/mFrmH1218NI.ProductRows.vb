@@ -246,16 +246,12 @@ Partial Public Class mFrmH1218NI
 #Region "商品検索実行関数"
     Private Function fnc商品検索(lngJAN As Long, sender As Object) As Boolean
         Dim bln有商品 As Boolean = False
-        Dim dtmStart日付 As Date
         Dim lngStart日付 As Integer
         Dim lngStart時間 As Integer
         Dim lngEnd日付 As Integer
         Dim lngEnd時間 As Integer
         Dim intTEnpo As Integer
         Dim intNowRow As Integer
-        Dim bln未来 As Boolean
-        Dim i_intMIXNo As Integer
-        Dim w_Sohn As clsSYOHN.mclsSYOHN.Data
 
         intNowRow = mrsSYOHN.CurrentRow.Index
         intTEnpo = txtTENPO.Text
@@ -419,7 +415,6 @@ Partial Public Class mFrmH1218NI
         Dim blnOK As Boolean
         Dim rstrCellName As String
         Dim rlngJAN As Long
-        Dim w_lngJAN As Long
 
         rintNowRow = mrsSYOHN.CurrentRow.Index       '参照している行取得
         rstrCellName = mrsSYOHN.CurrentCell.Name
@@ -437,11 +432,9 @@ Partial Public Class mFrmH1218NI
 
                 If fnc商品検索(rlngJAN, sender) Then
 
-                    w_lngJAN = 0
-                    w_lngJAN = Long.Parse(e.FormattedValue.ToString)
 
                     'JANチェック
-                    blnOK = fncJANCode_Chk(w_lngJAN, rintNowRow)
+                    blnOK = fncJANCode_Chk(rlngJAN, rintNowRow)
 
                     If blnOK = False Then
                         ' Cancelling keeps focus in the JAN cell until a valid code is entered.
@@ -534,7 +527,6 @@ Partial Public Class mFrmH1218NI
 #Region "Function KEY ペアレントオブジェクト"
     Private Sub NumericBoxEditingControl_KeyDown(sender As Object, e As KeyEventArgs)
         Dim intNowRow As Integer
-        Dim intNowCell As Integer
 
 
         If mrsSYOHN.CurrentRow Is Nothing Then

@@ -192,11 +192,9 @@ Partial Public Class mFrmH1218NI
 
         Dim result As Windows.Forms.DialogResult
         Dim strMsg As String = ""
-        Dim i As Integer
         Dim int処理区分 As Integer = 0
         Dim frmSel As frmH1218NI_配信
 
-        i = 0
         int処理区分 = mint処理区分
 
         ' The confirmation is shown only when gblnIni実行chk is True; otherwise the selected mode
@@ -361,12 +359,10 @@ Partial Public Class mFrmH1218NI
     ''' </summary>
     Private Function Fnc実行処理_Multi_Go(ByVal int処理区分 As Integer) As Boolean
 
-        Dim blnFlag As Boolean
 
         ' The result starts as True and is set to False by the first failing step; steps after a
         ' failure in the same branch are not run.
         Fnc実行処理_Multi_Go = True
-        blnFlag = True
 
 
         Select Case int処理区分
@@ -563,7 +559,7 @@ Partial Public Class mFrmH1218NI
 
                 ' The first store that fails stops the loop; rows already inserted for earlier
                 ' stores are only kept if the caller commits.
-                If .FncSQL_write_Exec_No((strSql)) = True Then
+                If .FncSQL_write_Exec_No(strSql) = True Then
 
                 Else
                     Fncミックスマッチ登録_Multi = False
