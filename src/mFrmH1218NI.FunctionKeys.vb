@@ -345,7 +345,7 @@ Partial Public Class mFrmH1218NI
             ' grid's numeric editor is left out.
             If TypeOf Me.ActiveControl Is NumericUpDownEditingControl = False Then
                 Dim intIndex As Integer
-                intIndex = CType(Me.ActiveControl, Object).Tag
+                intIndex = Me.ActiveControl.Tag
                 If mudt項目Data(intIndex).mintHome > 0 Then
                     Call subHome_Key_Down(intIndex)
                 End If
@@ -395,7 +395,7 @@ Partial Public Class mFrmH1218NI
             ' This applies only to quit, cancel and the staff key. NnsExitCheck is turned off on
             ' the focused box alone, and the False branch turns it back on for every box.
             If intI = F終了 Or intI = F中止 Or intI = F担当 Then
-                intIndex = CType(Me.ActiveControl, Object).Tag
+                intIndex = Me.ActiveControl.Tag
                 Select Case intIndex
                     Case Is = 2 : Me.txtTENPO.NnsExitCheck = False
                     Case Is = 3 : Me.txtCD.NnsExitCheck = False
