@@ -11,7 +11,7 @@ Public Class FormOrder
     End Function
 End Class
 
-' 本画面 mFrmH1218NI：GAPS 8 の仕事 1～14 を F キー・入力ボックス・明細で人と同じように行い、画面と DB を確かめる
+' 本画面 mFrmH1218NI：起動（J01）から終了（J14）までの仕事を名前の順に F キー・入力ボックス・明細で人と同じように行い、画面と DB を確かめる
 <TestCaseOrderer("H1218NI.Tests.FormOrder", "H1218NI.Tests")>
 Public Class FormTests
     Implements IClassFixture(Of FormTests.Screen)
