@@ -12,7 +12,7 @@ Module ModH1218NI_Main
     Public gintIni端末 As Integer
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
-    Public gintInt複数起動 As Integer
+    Public gintIni複数起動 As Integer
 
     Public gstrIniオラクル As String
 

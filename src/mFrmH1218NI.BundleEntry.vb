@@ -153,7 +153,7 @@ Partial Public Class mFrmH1218NI
         mblnChk_Cancel = False
     End Sub
 
-    Private Sub 適応日_LostFocus(sender As Object, e As EventArgs) Handles txt適用戻日.LostFocus
+    Private Sub txt適用戻日_LostFocus(sender As Object, e As EventArgs) Handles txt適用戻日.LostFocus
 
         Dim 開始日付 As Integer
         Dim 戻日付 As Integer

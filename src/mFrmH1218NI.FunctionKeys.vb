@@ -180,15 +180,15 @@ Partial Public Class mFrmH1218NI
         ' case, or when the lookup returns False, gintZeiHyoji stays 0.
         If (mudt項目Data(15).mstrMemo1 <> Nothing And mudt項目Data(15).mstrMemo2 <> Nothing) Then
             If (IsNumeric(Trim$(mudt項目Data(15).mstrMemo1)) And IsNumeric(Trim$(mudt項目Data(15).mstrMemo2))) Then
-                Dim oMamin As Integer
-                Dim oSUBin As Long
+                Dim intMain As Integer
+                Dim lngSub As Long
 
-                oMamin = CInt(Trim$(mudt項目Data(15).mstrMemo1))
-                oSUBin = CLng(Trim$(mudt項目Data(15).mstrMemo2))
+                intMain = CInt(Trim$(mudt項目Data(15).mstrMemo1))
+                lngSub = CLng(Trim$(mudt項目Data(15).mstrMemo2))
                 With gobjSname
                     .mudtSNAME(0).mintKAISYA = gintIni会社
-                    .mudtSNAME(0).mintMAIN = oMamin
-                    .mudtSNAME(0).mlngSUB = oSUBin
+                    .mudtSNAME(0).mintMAIN = intMain
+                    .mudtSNAME(0).mlngSUB = lngSub
                     If Not .fncその他名_get() Then
                     Else
                         gintZeiHyoji = .mudtSNAME(0).mdecVALUE1
@@ -288,7 +288,7 @@ Partial Public Class mFrmH1218NI
 
         mintCD = 0
         '店舗開始チェック**************************************
-        Call 処理店舗＿Cheak()
+        Call sub処理店舗_Check()
 
         txtﾐｯｸｽﾏｯﾁ名.Enabled = False  'C
         txt適用日付.Enabled = False  'D
@@ -304,7 +304,7 @@ Partial Public Class mFrmH1218NI
 
     End Sub
 
-    Private Sub 処理店舗＿Cheak()
+    Private Sub sub処理店舗_Check()
 
         ' With the store lock on, the store is always 0 and entry starts at the code box.
         If gintSyohnTenpoLock = 1 Then

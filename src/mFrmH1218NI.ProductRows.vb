@@ -269,10 +269,10 @@ Partial Public Class mFrmH1218NI
             .mlngCD = lngJAN
             bln有商品 = gobjSyohn.fnc商品_get()
             ' A product passes this check only if it is free (0) or already belongs to this bundle
-            ' (mintCD). Any other bundle number goes to fncCheage_Quest.
+            ' (mintCD). Any other bundle number goes to fncミックス終了CHK.
             If .mintMIX = mintCD Or .mintMIX = 0 Then
             Else
-                If fncCheage_Quest() Then ''■■■■仮対応
+                If fncミックス終了CHK() Then ''■■■■仮対応
                 Else
                     Return False
                 End If
@@ -322,7 +322,7 @@ Partial Public Class mFrmH1218NI
     ''' values are yyyyMMdd integers, so they compare in date order. A bundle ending today still
     ''' counts as in use. If the bundle cannot be found, this returns False with no message.
     ''' </summary>
-    Private Function fncCheage_Quest() As Boolean
+    Private Function fncミックス終了CHK() As Boolean
         Dim rIntMIXNo As Integer
         Dim ret As Boolean = True
         rIntMIXNo = gobjSyohn.mudtSYOHN(0).mintMIX
