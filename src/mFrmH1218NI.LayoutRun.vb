@@ -743,8 +743,6 @@ Partial Public Class mFrmH1218NI
         ' transaction.
         Dim strsql As String = ""
 
-
-
         FncMIX_新規処理 = True
 
         With gobjMixmt
@@ -777,8 +775,6 @@ Partial Public Class mFrmH1218NI
         ' Builds the changed bundle row from the grid and writes it through the shared
         ' transaction.
         Dim strsql As String = ""
-
-
 
         FncMIX_変更処理 = True
 
